@@ -1,0 +1,4 @@
+Partial Class frmGPSMain
+    Inherits System.Windows.Forms.Form
+
+End Class

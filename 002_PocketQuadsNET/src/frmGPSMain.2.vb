@@ -1,0 +1,30 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.Data.SqlServerCe
+Imports System.Data.SqlClient
+
+Imports ASpriteDotNet
+
+Imports System.Drawing
+Imports System.Windows.Forms
+
+Imports System.IO.Ports
+Imports Microsoft.VisualBasic
+
+Imports Microsoft.WindowsCE.Forms
+
+Imports System.Data.Common
+
+Imports GpsTools.NETCF.IO
+Imports System.Math
+
+
+Partial Public Class frmGPSMain
+    Inherits System.Windows.Forms.Form
+#Region " Windows Form Designer generated code "
+
+
+#End Region
+
+End Class
