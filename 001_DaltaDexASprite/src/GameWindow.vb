@@ -370,9 +370,9 @@ Public Class GameWindow
 
         'Add possible hitspot
         rect2 = New Rectangle(0, 0, m_iBoundsWidth, m_iBoundsHeight)
-        rect3 = New Rectangle(sprTmp.X, sprTmp.Y, sprTmp.X + sprTmp.Width, sprTmp.Y + sprTmp.Height)
+        rect3 = New Rectangle(sprTmp.X, sprTmp.Y, sprTmp.Width, sprTmp.Height)
         rect1 = Rectangle.Intersect(rect2, rect3)
-        SpriteOnScreen = rect1.IsEmpty
+        SpriteOnScreen = Not rect1.IsEmpty
     End Function
 
     Private Sub CheckBoundaryCollisions(ByVal sprCheck As Sprite)
@@ -409,9 +409,9 @@ Public Class GameWindow
 
         While eSprite.MoveNext
             sprTmp = DirectCast(eSprite.Current, Sprite)
-            ' Sprites are tested in list order, and every active sprite that Sprite.Item reports
+            ' Sprites are tested in list order, and every active sprite that Sprite.IntersectsPoint reports
             ' under the cursor raises an event, so overlapping sprites each get one.
-            If (sprTmp.IsActive AndAlso sprTmp.Item(e.X, e.Y)) Then
+            If (sprTmp.IsActive AndAlso sprTmp.IntersectsPoint(e.X, e.Y)) Then
                 RaiseEvent SpriteCollisionMouse(sprTmp, e.X, e.Y)
             End If
         End While

@@ -11,9 +11,9 @@ Public Class Utility
     Public Shared Function AppPath() As String
         Dim strFolder As String
         strFolder = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase.ToString)
-        ' GetDirectoryName turns the CodeBase URI into a "file:\" prefixed path, so removing that
-        ' prefix leaves a plain folder path.
-        strFolder = Replace(strFolder, "file:\", "")
+        ' GetDirectoryName turns the CodeBase URI into a "file:\" prefixed path ("file:/" under
+        ' Mono), so removing that prefix leaves a plain folder path.
+        strFolder = Replace(Replace(strFolder, "file:\", ""), "file:", "")
         Return strFolder
     End Function
     ''' <summary>
