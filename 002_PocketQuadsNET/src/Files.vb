@@ -63,8 +63,8 @@ Module Files
 
         JobIsOpen = True
         ' The label shows only the file name. For example, \My Documents\job1.cdb shows job1.cdb,
-        ' and a path without a backslash is shown whole.
-        begN = InStrRev(MyFile, "\")
+        ' and a path without a separator is shown whole.
+        begN = InStrRev(MyFile, IO.Path.DirectorySeparatorChar)
         If begN = 0 Then
             formGPSMain.LJobName.Text = MyFile
         Else
@@ -115,7 +115,7 @@ Module Files
             End If
         End If
         ' The template database PQMaster.cdb is expected in the same folder as the executable.
-        MasterFile = GetAppPath() + "\PQMaster.cdb"
+        MasterFile = DaltaDex.ASprite.Utility.AppPath() + "\PQMaster.cdb"
         System.IO.File.Copy(MasterFile, NewPath, True)
         bRet = True
 

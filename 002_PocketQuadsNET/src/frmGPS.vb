@@ -466,14 +466,15 @@ Public Class frmGPS
         fBigView.Visible = False
     End Sub
 
-    Private Sub frmGPS_Activated(sender As Object, e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmGPS_Activated(sender As Object, e As System.EventArgs) Handles MyBase.Activated, MyBase.VisibleChanged
 
         LJobDatum.Text = "Job: " & formSettings.Combo2.Text
         LImageDatum.Text = "Image: " & formSettings.Combo1.Text
 
 
-        ' Other forms request a start or stop through gTag. Both handlers clear the tag so the
-        ' request runs once.
+        ' Other forms request a start or stop through gTag, then show and hide this form. Showing
+        ' runs the request, since Mono activates a form only later, if at all. Both handlers clear
+        ' the tag so the request runs once.
         If gTag = "GPSStart" Then
             bStart_Click(sender, e)
         ElseIf gTag = "GPSStop" Then

@@ -19,7 +19,7 @@ Partial Public Class frmGPSMain
 
 #Region " Event Handlers "
 
-    Private Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem10.Click
         Call EndMyApp()
     End Sub
 
@@ -60,7 +60,7 @@ Partial Public Class frmGPSMain
             Game1.Visible = True
     End Sub
 
-    Private Sub MenuItem16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem16.Click
 
         If JobIsOpen = False Then
             FlashMessage("Open a Job", True, 1000)
@@ -92,7 +92,7 @@ Partial Public Class frmGPSMain
         Return MyIcon
     End Function
 
-    Private Sub ToolBar1_ButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs)
+    Private Sub ToolBar1_ButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar1.ButtonClick
 
         Dim strMessage As String = String.Empty
 
@@ -142,14 +142,14 @@ Partial Public Class frmGPSMain
         End If
     End Sub
 
-    Private Sub frmGPSMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmGPSMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim RG As New RegAccess
 
         Dim strPrevJob As String
         Dim bPrevJob As Boolean
 
         Call WaitCursor(True)
-        MyPath = GetAppPath()
+        MyPath = DaltaDex.ASprite.Utility.AppPath()
 
         'Load game screen
         Game1 = New DaltaDex.ASprite.GameWindow
@@ -164,11 +164,11 @@ Partial Public Class frmGPSMain
             BackgroundW = Me.Width
             BackgroundH = Me.Height
         End With
-        Dim bmImage As New Bitmap(MyPath & "\PQNetBackground.png")
+        Dim bmImage As New Bitmap(MyPath & IO.Path.DirectorySeparatorChar & "PQNetBackground.png")
         Game1.DrawBackgroundImage(bmImage, 0, 0, True)
         Game1.DrawSetTransparentColor(171, 160, 0)
 
-        m_bmStar = New Bitmap(MyPath & "\GPS_Location_Dual.gif")
+        m_bmStar = New Bitmap(MyPath & IO.Path.DirectorySeparatorChar & "GPS_Location_Dual.gif")
         InitGPSSprite()
 
         m_lTicks = 0
@@ -348,7 +348,7 @@ Partial Public Class frmGPSMain
         End If
     End Sub
 
-    Private Sub fOverview_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub fOverview_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles fOverview.Paint
 
         Dim g As Graphics
         Dim x, y, StartX, StartY, Col, Row As Integer
@@ -422,7 +422,7 @@ Partial Public Class frmGPSMain
 
     'redraws the grid after selecting the new one, the redraws the 
     'image tile selected so both images are loaded when you do the mousedown event
-    Private Sub fOverview_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub fOverview_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles fOverview.MouseDown
         Dim xx, yy, Slice As Integer
 
         'Compute cell and Slice of data where the user DOWN clicked
@@ -496,11 +496,11 @@ Partial Public Class frmGPSMain
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         fExport.Visible = False
     End Sub
 
-    Private Sub ExportEntire_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExportEntire_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportEntire.Click
         Dim response As DialogResult
         Dim strExport As String
 
@@ -515,7 +515,7 @@ Partial Public Class frmGPSMain
         Game1.Visible = True
     End Sub
 
-    Private Sub MenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem9.Click
         Dim positive As Integer
         Dim verString As String
         Dim ask As String
@@ -544,23 +544,23 @@ Partial Public Class frmGPSMain
         End If
     End Sub
 
-    Private Sub ScaleFactor_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ScaleFactor_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles ScaleFactor.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub ScaleFactor_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ScaleFactor_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles ScaleFactor.LostFocus
         InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DecimalPlaces_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DecimalPlaces_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DecimalPlaces.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub DecimalPlaces_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DecimalPlaces_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DecimalPlaces.LostFocus
         InputPanel1.Enabled = False
     End Sub
 
-    Private Sub MenuItem12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem12.Click
 
         If JobIsOpen = False Then
             FlashMessage("Open a Job", True, 1000)
@@ -803,7 +803,7 @@ Partial Public Class frmGPSMain
         End If
     End Sub
 
-    Private Sub MenuItem13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem13.Click
         'Settings
         If IsNothing(formSettings) Then
             formSettings = New frmSettings
@@ -811,7 +811,7 @@ Partial Public Class frmGPSMain
         formSettings.Show()
     End Sub
 
-    Private Sub MenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem15.Click
         If JobIsOpen = False Then
             FlashMessage("Open a Job", True, 1000)
         Else
@@ -823,7 +823,7 @@ Partial Public Class frmGPSMain
         End If
     End Sub
 
-    Private Sub MenuItem14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem14.Click
         If JobIsOpen = False Then
             FlashMessage("Open a Job", True, 1000)
         Else
@@ -846,18 +846,18 @@ Partial Public Class frmGPSMain
         End If
     End Sub
 
-    Private Sub frmGPSMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub frmGPSMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' Closing this form is always refused; MenuItem10 calls EndMyApp instead.
         e.Cancel = True
     End Sub
 
-    Private Sub MenuItem27_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem27_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem27.Click
         'Shows the Satellite info panel
         formViewSats.Show()
         formViewSats.BringToFront()
     End Sub
 
-    Private Sub MenuItem25_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem25_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem25.Click
 
         'Turns on side menu to init GPS
         FlashMessage("Connecting...", True, 0)
@@ -872,7 +872,7 @@ Partial Public Class frmGPSMain
         formGPS.Hide()
     End Sub
 
-    Private Sub MenuItem26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem26.Click
         formGPS.Show()
         formGPS.BringToFront()
     End Sub

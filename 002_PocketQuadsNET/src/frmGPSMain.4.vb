@@ -87,7 +87,7 @@ Partial Public Class frmGPSMain
     ''' This toggles test playback. Playback starts only if the test file opens, otherwise all flags
     ''' stay off.
     ''' </summary>
-    Private Sub MenuItem29_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub MenuItem29_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItem29.Click
         Dim MB As Integer
 
         If GPSTest = False Then
@@ -160,7 +160,7 @@ Partial Public Class frmGPSMain
         InputPanel1.Enabled = False
     End Sub
 
-    Private Sub Game1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Game1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Game1.MouseUp
         Dim xx As Integer
         Dim yy As Integer
         Dim xa As Integer
@@ -562,7 +562,7 @@ Partial Public Class frmGPSMain
     ''' <summary>
     ''' The check mark toggles together with TapDist, so the two stay in step.
     ''' </summary>
-    Private Sub MenuItem19_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub MenuItem19_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItem19.Click
         ' Tap Distance
         TapDist = Not TapDist
         MenuItem19.Checked = Not MenuItem19.Checked
@@ -602,7 +602,7 @@ Partial Public Class frmGPSMain
 
 #Region "GPS Mouse Click"
 
-    Private Sub Game1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Game1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Game1.MouseMove
 
         If ImageNameClipped = "" Then Exit Sub
 
@@ -686,7 +686,7 @@ Partial Public Class frmGPSMain
 
 #Region "GPS Arrow keys - Panning the image"
 
-    Private Sub frmGPSMain_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub frmGPSMain_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles MyBase.KeyDown
         Select Case e.KeyValue
             ' Handle arrow keys
             Case Keys.Up
@@ -732,19 +732,19 @@ Partial Public Class frmGPSMain
     ''' <summary>
     ''' Only one scale item is checked at a time.
     ''' </summary>
-    Private Sub MenuItem21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem21.Click
         MenuItem21.Checked = True
         MenuItem22.Checked = False
         MenuItem23.Checked = False
         MapScale = 24
     End Sub
-    Private Sub MenuItem22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem22.Click
         MenuItem21.Checked = False
         MenuItem22.Checked = True
         MenuItem23.Checked = False
         MapScale = 100
     End Sub
-    Private Sub MenuItem23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem23.Click
         MenuItem21.Checked = False
         MenuItem22.Checked = False
         MenuItem23.Checked = True
@@ -759,7 +759,7 @@ Partial Public Class frmGPSMain
     ''' <summary>
     ''' This toggles tap edit, and the menu check mark follows it.
     ''' </summary>
-    Private Sub MenuItem18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem18.Click
         TapEdit = Not TapEdit
         MenuItem18.Checked = Not MenuItem18.Checked
     End Sub

@@ -8,7 +8,7 @@ Imports System.Drawing
 Partial Public Class frmGPSMain
     Inherits System.Windows.Forms.Form
 
-    Private Sub MenuItem28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem28.Click
         'Add Saved Pt Location
         With fRecord
             .Top = 0
@@ -33,7 +33,7 @@ Partial Public Class frmGPSMain
         'Turn OFF InputPanel1
         InputPanel1.Enabled = False
     End Sub
-    Private Sub Game1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Game1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Game1.MouseDown
         '4Dir is Pushed and We press the mouse button down
         If btn4Dir.Pushed = True Then
             If TapEdit = True Then 'we are editing a tap point. We single click once on the point to start editing then again at the new location.
@@ -238,7 +238,7 @@ Partial Public Class frmGPSMain
 
     End Sub
 
-    Private Sub frmGPSMain_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmGPSMain_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' "DMSBACK" means the DMS entry was cancelled, so only the tag is cleared.
         If gTag = "DMSBACK" Then
             gTag = String.Empty 'do nothing
@@ -277,7 +277,7 @@ Partial Public Class frmGPSMain
         'active or inactive - Overview of the current site
         MenuItem41.Checked = Not MenuItem41.Checked
     End Sub
-    Private Sub fOverview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub fOverview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fOverview.Click
         'No code is needed.
     End Sub
     Private Sub MenuItem42_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem42.Click
@@ -324,6 +324,6 @@ Partial Public Class frmGPSMain
         'stop moving the frame.
         FrameMove = False
     End Sub
-    Private Sub MenuItem11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem11.Click
     End Sub
 End Class

@@ -12,6 +12,16 @@ Partial Public Class frmGPSMain
 
 #Region " Windows Form Designer generated code "
 
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        ' The arrow keys reach frmGPSMain_KeyDown while a control on the form has the focus.
+        Me.KeyPreview = True
+    End Sub
+
 #End Region
 
 End Class

@@ -33,10 +33,10 @@ Public Class frmViewSats
             .Top = 0
             .DrawInit(Me, Me.Width, Me.Height - 60, False, False)
         End With
-        Dim MyBackgroundImage As Bitmap = New Bitmap(Globals.MyPath & "\SatBG.bmp")
+        Dim MyBackgroundImage As Bitmap = New Bitmap(Globals.MyPath & IO.Path.DirectorySeparatorChar & "SatBG.bmp")
         Game1.DrawBackgroundImage(MyBackgroundImage, 0, 0, True)
         Game1.DrawSetTransparentColor(CType(0, Byte), CType(0, Byte), CType(0, Byte))
-        m_bmStar = New Bitmap(Globals.MyPath + "\GPS_Sats.gif")
+        m_bmStar = New Bitmap(Globals.MyPath + IO.Path.DirectorySeparatorChar + "GPS_Sats.gif")
         ' The bitmap must be loaded before INITSats, because every sprite loads its frames from
         ' m_bmStar.
         INITSats()

@@ -614,13 +614,13 @@ LeaveFunction:
         Dim ImageNameClipped As String
 
         Dim dpos As Integer
-        dpos = InStrRev(LCase(MyString), "\")
-        ' With no backslash, the input is returned unchanged and CurrentQuad is not set.
+        dpos = InStrRev(LCase(MyString), IO.Path.DirectorySeparatorChar)
+        ' With no path separator, the input is returned unchanged and CurrentQuad is not set.
         If dpos = 0 Then
             BuildSlicePath = MyString
         Else
             ImageNameClipped = Right(MyString, Len(MyString) - dpos)
-            BuildSlicePath = MyString & "\" & ImageNameClipped
+            BuildSlicePath = MyString & IO.Path.DirectorySeparatorChar & ImageNameClipped
             CurrentQuad = ImageNameClipped
         End If
     End Function

@@ -974,7 +974,7 @@ Module modSPCProj
     ''' SPC_Select. Both need this to have run first.
     ''' </summary>
     Public Sub OpenSPC()
-        Dim SPCPath As String = Files.GetAppPath + "\SPCTable.cdb"
+        Dim SPCPath As String = DaltaDex.ASprite.Utility.AppPath + "\SPCTable.cdb"
         dbCNSPC = New InTheHand.Data.Adoce.AdoceConnection
         dbRSSPC = New InTheHand.Data.Adoce.Recordset
 

@@ -1,0 +1,17 @@
+' Stand-ins for the OpenNETCF.Windows.Forms controls of the Compact Framework, which can't be had
+' here. Each hands on to the Windows Forms class that does the same work.
+
+''' <summary>A container used as a panel on the forms, with Text and BorderStyle.</summary>
+Public Class GroupBox
+    Inherits System.Windows.Forms.Panel
+End Class
+
+''' <summary>Plays a WAV file: SoundLocation, Play and PlaySync.</summary>
+Public Class SoundPlayer
+    Inherits System.Media.SoundPlayer
+End Class
+
+''' <summary>Picks a colour: Color, CustomColors and ShowDialog.</summary>
+Public Class ColorDialog
+    Inherits System.Windows.Forms.ColorDialog
+End Class
