@@ -431,6 +431,8 @@ Module Files
             formGPSMain.tStakePt.Focus()
 
         ElseIf iCallingSub = 2 Then
+            ' Closing frmEdit disposes it, so the next view needs a new one.
+            If formEdit.IsDisposed Then formEdit = New frmEdit
             formEdit.Show()
             formEdit.BringToFront()
             formEdit.Focus()

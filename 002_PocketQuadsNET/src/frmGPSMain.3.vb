@@ -608,6 +608,9 @@ Partial Public Class frmGPSMain
 
     Private Sub NorthingIn_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NorthingIn.GotFocus
         'Pop DMS
+        ' Focus comes back here from the keypad before Mono activates this form, so its result is
+        ' taken now, and the keypad is not opened again.
+        If gTag = "DMSGO" Or gTag = "DMSBACK" Then frmGPSMain_Activated(sender, e) : Exit Sub
         If oLatLong.Checked = True Then
             If cbDMS.Checked = True Then
                 If IsNothing(formUtilities) Then
@@ -635,6 +638,9 @@ Partial Public Class frmGPSMain
 
     Private Sub EastingIn_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EastingIn.GotFocus
         'Pop DMS
+        ' Focus comes back here from the keypad before Mono activates this form, so its result is
+        ' taken now, and the keypad is not opened again.
+        If gTag = "DMSGO" Or gTag = "DMSBACK" Then frmGPSMain_Activated(sender, e) : Exit Sub
         If oLatLong.Checked = True Then
             If cbDMS.Checked = True Then
                 If IsNothing(formUtilities) Then

@@ -279,7 +279,7 @@ Partial Public Class frmGPSMain
                     InvToE = gKeepClickE
                     InvToWP = "Tap"
                     ' Draw Red Dot at this point.
-                    ShowDot(Color.Red.ToArgb)
+                    ShowDot(RGB(255, 0, 0))
 
                 End If
 

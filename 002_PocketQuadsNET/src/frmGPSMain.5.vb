@@ -44,6 +44,8 @@ Partial Public Class frmGPSMain
                 Game1_MouseUp(sender, e)
             Else 'We are not editing something from tap ...
             End If
+            ' On the device a stylus move came next, so this tap's lift did not count a second time.
+            If TapEdit Or TapDist Then Game1_MouseMove(sender, e)
         End If
     End Sub
     Private Sub cbNE_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbNE.CheckStateChanged

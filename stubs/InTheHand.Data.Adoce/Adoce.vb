@@ -40,19 +40,19 @@ End Class
 ''' <summary>One column of the current row, or of the row being added.</summary>
 Public Class Field
     Private ReadOnly m_rs As Recordset
-    Private ReadOnly m_iCol As Integer
+    Private ReadOnly m_sName As String
 
-    Friend Sub New(ByVal rs As Recordset, ByVal iCol As Integer)
+    Friend Sub New(ByVal rs As Recordset, ByVal sName As String)
         m_rs = rs
-        m_iCol = iCol
+        m_sName = sName
     End Sub
 
     Public Property Value() As Object
         Get
-            Return m_rs.CurrentRow()(m_iCol)
+            Return m_rs.CurrentRow()(m_sName)
         End Get
         Set(ByVal Value As Object)
-            m_rs.CurrentRow()(m_iCol) = If(Value, DBNull.Value)
+            m_rs.CurrentRow()(m_sName) = If(Value, DBNull.Value)
         End Set
     End Property
 
@@ -70,14 +70,12 @@ Public Class Recordset
     Implements IList, ITypedList, IDisposable
 
     Private m_cn As AdoceConnection
-    Private m_sTable As String
-    Private m_sColumns() As String = {}
-    Private ReadOnly m_Rows As New List(Of Object())
-    Private m_NewRow() As Object
+    Private m_Table As New DataTable
+    Private m_NewRow As DataRow
     Private m_iPos As Integer
 
     ''' <summary>
-    ''' Runs sSource. "CREATE DATABASE 'path'" creates an empty database file; a SELECT reads its
+    ''' Runs Source. "CREATE DATABASE 'path'" creates an empty database file; a SELECT reads its
     ''' rows; any other statement is executed on the connection.
     ''' </summary>
     Public Sub Open(ByVal Source As String, Optional ByVal ActiveConnection As AdoceConnection = Nothing, Optional ByVal Lock As LockType = LockType.Optimistic, Optional ByVal Options As CommandType = CommandType.Text)
@@ -93,23 +91,15 @@ Public Class Recordset
                 cmd.ExecuteNonQuery()
                 Return
             End If
-            m_sTable = Text.RegularExpressions.Regex.Match(Source, "\bFROM\s+(\w+)", Text.RegularExpressions.RegexOptions.IgnoreCase).Groups(1).Value
+            m_Table = New DataTable(Text.RegularExpressions.Regex.Match(Source, "\bFROM\s+(\w+)", Text.RegularExpressions.RegexOptions.IgnoreCase).Groups(1).Value)
             Using rd As SqliteDataReader = cmd.ExecuteReader()
-                ReDim m_sColumns(rd.FieldCount - 1)
-                For i As Integer = 0 To rd.FieldCount - 1
-                    m_sColumns(i) = rd.GetName(i)
-                Next
-                While rd.Read()
-                    Dim row(rd.FieldCount - 1) As Object
-                    rd.GetValues(row)
-                    m_Rows.Add(row)
-                End While
+                m_Table.Load(rd)
             End Using
         End Using
     End Sub
 
     Public Sub Close()
-        m_Rows.Clear()
+        m_Table.Clear()
         m_NewRow = Nothing
         m_iPos = 0
     End Sub
@@ -120,13 +110,13 @@ Public Class Recordset
 
     Public ReadOnly Property Count() As Integer Implements ICollection.Count
         Get
-            Return m_Rows.Count
+            Return m_Table.Rows.Count
         End Get
     End Property
 
     Public ReadOnly Property EOF() As Boolean
         Get
-            Return m_iPos >= m_Rows.Count
+            Return m_iPos >= Count
         End Get
     End Property
 
@@ -146,44 +136,43 @@ Public Class Recordset
     End Sub
 
     Public Sub MoveLast()
-        m_iPos = m_Rows.Count - 1
+        m_iPos = Count - 1
     End Sub
 
     Public ReadOnly Property Fields(ByVal Name As String) As Field
         Get
-            Dim iCol As Integer = Array.FindIndex(m_sColumns, Function(s) String.Equals(s, Name, StringComparison.OrdinalIgnoreCase))
-            If iCol < 0 Then Throw New ArgumentException("No column " & Name & " in " & m_sTable & ".")
-            Return New Field(Me, iCol)
+            If Not m_Table.Columns.Contains(Name) Then Throw New ArgumentException("No column " & Name & " in " & m_Table.TableName & ".")
+            Return New Field(Me, Name)
         End Get
     End Property
 
-    Friend Function CurrentRow() As Object()
+    Friend Function CurrentRow() As DataRow
         If m_NewRow IsNot Nothing Then Return m_NewRow
-        If m_iPos < 0 OrElse m_iPos >= m_Rows.Count Then Throw New InvalidOperationException("There is no current row.")
-        Return m_Rows(m_iPos)
+        If m_iPos < 0 OrElse m_iPos >= Count Then Throw New InvalidOperationException("There is no current row.")
+        Return m_Table.Rows(m_iPos)
     End Function
 
     ''' <summary>Starts a new row; its fields are set through Fields and written by Update.</summary>
     Public Sub AddNew()
-        m_NewRow = Enumerable.Repeat(Of Object)(DBNull.Value, m_sColumns.Length).ToArray
+        m_NewRow = m_Table.NewRow()
     End Sub
 
     ''' <summary>Inserts the new row into the table, with its values as parameters.</summary>
     Public Sub Update()
         Dim sNames As New List(Of String), sParams As New List(Of String)
         Using cmd As New SqliteCommand(m_cn.Connection)
-            For i As Integer = 0 To m_sColumns.Length - 1
-                If Not IsDBNull(m_NewRow(i)) Then
-                    sNames.Add(m_sColumns(i))
-                    sParams.Add("@p" & i)
-                    cmd.Parameters.AddWithValue("@p" & i, m_NewRow(i))
+            For Each col As DataColumn In m_Table.Columns
+                If Not IsDBNull(m_NewRow(col)) Then
+                    sNames.Add(col.ColumnName)
+                    sParams.Add("@p" & sParams.Count)
+                    cmd.Parameters.AddWithValue(sParams.Last, m_NewRow(col))
                 End If
             Next
-            cmd.CommandText = "INSERT INTO " & m_sTable & " (" & String.Join(", ", sNames) & ") VALUES (" & String.Join(", ", sParams) & ")"
+            cmd.CommandText = "INSERT INTO " & m_Table.TableName & " (" & String.Join(", ", sNames) & ") VALUES (" & String.Join(", ", sParams) & ")"
             cmd.ExecuteNonQuery()
         End Using
-        m_Rows.Add(m_NewRow)
-        m_iPos = m_Rows.Count - 1
+        m_Table.Rows.Add(m_NewRow)
+        m_iPos = Count - 1
         m_NewRow = Nothing
     End Sub
 
@@ -193,7 +182,7 @@ Public Class Recordset
     Default Public Property Item(ByVal Index As Integer) As Object Implements IList.Item
         Get
             m_iPos = Index
-            Return m_Rows(Index)
+            Return m_Table.DefaultView(Index)
         End Get
         Set(ByVal Value As Object)
             Throw New NotSupportedException()
@@ -201,60 +190,12 @@ Public Class Recordset
     End Property
 
     Public Function GetItemProperties(ByVal ListAccessors() As PropertyDescriptor) As PropertyDescriptorCollection Implements ITypedList.GetItemProperties
-        Return New PropertyDescriptorCollection(Array.ConvertAll(m_sColumns, Function(s) CType(New ColumnDescriptor(s, Array.IndexOf(m_sColumns, s)), PropertyDescriptor)))
+        Return CType(m_Table.DefaultView, ITypedList).GetItemProperties(ListAccessors)
     End Function
 
     Public Function GetListName(ByVal ListAccessors() As PropertyDescriptor) As String Implements ITypedList.GetListName
-        Return m_sTable
+        Return m_Table.TableName
     End Function
-
-    ''' <summary>A column of the rows handed to a binding.</summary>
-    Private Class ColumnDescriptor
-        Inherits PropertyDescriptor
-        Private ReadOnly m_iCol As Integer
-
-        Public Sub New(ByVal Name As String, ByVal iCol As Integer)
-            MyBase.New(Name, Nothing)
-            m_iCol = iCol
-        End Sub
-
-        Public Overrides Function GetValue(ByVal Component As Object) As Object
-            Return CType(Component, Object())(m_iCol)
-        End Function
-
-        Public Overrides ReadOnly Property ComponentType() As Type
-            Get
-                Return GetType(Object())
-            End Get
-        End Property
-
-        Public Overrides ReadOnly Property IsReadOnly() As Boolean
-            Get
-                Return True
-            End Get
-        End Property
-
-        Public Overrides ReadOnly Property PropertyType() As Type
-            Get
-                Return GetType(Object)
-            End Get
-        End Property
-
-        Public Overrides Function CanResetValue(ByVal Component As Object) As Boolean
-            Return False
-        End Function
-
-        Public Overrides Sub ResetValue(ByVal Component As Object)
-        End Sub
-
-        Public Overrides Sub SetValue(ByVal Component As Object, ByVal Value As Object)
-            Throw New NotSupportedException()
-        End Sub
-
-        Public Overrides Function ShouldSerializeValue(ByVal Component As Object) As Boolean
-            Return False
-        End Function
-    End Class
 
     Public ReadOnly Property IsReadOnly() As Boolean Implements IList.IsReadOnly
         Get
@@ -270,7 +211,7 @@ Public Class Recordset
 
     Public ReadOnly Property SyncRoot() As Object Implements ICollection.SyncRoot
         Get
-            Return m_Rows
+            Return m_Table
         End Get
     End Property
 
@@ -281,19 +222,19 @@ Public Class Recordset
     End Property
 
     Public Function Contains(ByVal Value As Object) As Boolean Implements IList.Contains
-        Return m_Rows.Contains(TryCast(Value, Object()))
+        Return CType(m_Table.DefaultView, IList).Contains(Value)
     End Function
 
     Public Function IndexOf(ByVal Value As Object) As Integer Implements IList.IndexOf
-        Return m_Rows.IndexOf(TryCast(Value, Object()))
+        Return CType(m_Table.DefaultView, IList).IndexOf(Value)
     End Function
 
     Public Sub CopyTo(ByVal Dest As Array, ByVal Index As Integer) Implements ICollection.CopyTo
-        CType(m_Rows, ICollection).CopyTo(Dest, Index)
+        m_Table.DefaultView.CopyTo(Dest, Index)
     End Sub
 
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return m_Rows.GetEnumerator()
+        Return m_Table.DefaultView.GetEnumerator()
     End Function
 
     Public Function Add(ByVal Value As Object) As Integer Implements IList.Add

@@ -55,7 +55,7 @@ Module App
     ''' <summary>
     ''' Runs a user's action on the UI thread. Each modal dialog it opens gets the next answer: a
     ''' message box the button of that text (the first button when there is none), any other
-    ''' dialog the text typed into its first text box, then its OK, Open or Save button (Cancel when
+    ''' dialog the text typed into its last text box, then its OK, Open or Save button (Cancel when
     ''' there is none). Returns the text each dialog showed.
     ''' </summary>
     Function Run(ByVal action As Action, ParamArray answers() As String) As List(Of String)
@@ -70,23 +70,27 @@ Module App
                                    bDone = True
                                End Sub)
         Wait(Function()
+                 Dim btn As Button = Nothing
                  If Not bDone Then
                      Ui(Sub()
-                            Dim dlg As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso Not answered.Contains(f))
+                            Dim dlg As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not answered.Contains(f))
                             If dlg Is Nothing Then Return
                             answered.Add(dlg)
                             Dim sText As Object = dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(dlg)
                             shown.Add(If(sText, dlg.Text).ToString)
-                            Answer(dlg, If(shown.Count <= answers.Length, answers(shown.Count - 1), Nothing), sText IsNot Nothing)
+                            btn = Answer(dlg, If(shown.Count <= answers.Length, answers(shown.Count - 1), Nothing), sText IsNot Nothing)
                         End Sub)
                  End If
+                 ' The click may open another dialog, so it is not waited for.
+                 If btn IsNot Nothing Then formSplash.BeginInvoke(New Action(AddressOf btn.PerformClick))
                  Return bDone
              End Function, 120)
         If err IsNot Nothing Then Throw New Exception(err.Message, err)
         Return shown
     End Function
 
-    Private Sub Answer(ByVal dlg As Form, ByVal sAnswer As String, ByVal bMessageBox As Boolean)
+    ''' <summary>Types the answer into the dialog and returns the button to click.</summary>
+    Private Function Answer(ByVal dlg As Form, ByVal sAnswer As String, ByVal bMessageBox As Boolean) As Button
         Dim ctls As New List(Of Control)
         Dim all As Action(Of Control) = Sub(c)
                                             ctls.Add(c)
@@ -96,16 +100,13 @@ Module App
                                         End Sub
         all(dlg)
         Dim buttons = ctls.OfType(Of Button)
-        If bMessageBox Then
-            buttons.FirstOrDefault(Function(b) sAnswer Is Nothing OrElse b.Text = sAnswer).PerformClick()
-            Return
-        End If
+        If bMessageBox Then Return buttons.First(Function(b) sAnswer Is Nothing OrElse b.Text = sAnswer)
         If sAnswer IsNot Nothing Then
-            Dim box As Control = ctls.FirstOrDefault(Function(c) TypeOf c Is TextBox OrElse (TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle <> ComboBoxStyle.DropDownList))
+            Dim box As Control = ctls.LastOrDefault(Function(c) TypeOf c Is TextBox OrElse c.GetType Is GetType(ComboBox))
             If box IsNot Nothing Then box.Text = sAnswer
         End If
-        buttons.First(Function(b) If(sAnswer Is Nothing, b.Text = "Cancel", {"OK", "Open", "Save"}.Contains(b.Text))).PerformClick()
-    End Sub
+        Return buttons.First(Function(b) If(sAnswer Is Nothing, b.Text = "Cancel", {"OK", "Open", "Save"}.Contains(b.Text)))
+    End Function
 
     ''' <summary>A tap on a control: the stylus goes down and comes up at one spot.</summary>
     Sub Tap(ByVal ctl As Control, ByVal x As Integer, ByVal y As Integer)
@@ -121,6 +122,33 @@ Module App
         Run(Sub() formGPSMain.MenuItem3.PerformClick(), sFile)
         Return sFile
     End Function
+
+    ''' <summary>A pixel of the map's background image, where points, lines and text are drawn.</summary>
+    Function MapPixel(ByVal x As Integer, ByVal y As Integer) As Integer
+        Return Ui(Function()
+                      Dim bmp = CType(GetType(DaltaDex.ASprite.GameWindow).GetField("m_bmBackground", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(formGPSMain.Game1), Bitmap)
+                      Return bmp.GetPixel(x, y).ToArgb
+                  End Function)
+    End Function
+
+    ''' <summary>A new job with the quad O45111E5 loaded by File > Load Quad Sheet.</summary>
+    Function NewJobOnQuad(ByVal sName As String) As String
+        Dim sJob As String = NewJob(sName)
+        Run(Sub() formGPSMain.MenuItem2.PerformClick(), MakeQuad())
+        Return sJob
+    End Function
+
+    ''' <summary>Points of jobs.md's made-up data set, in the .asc format File > Import Points reads.</summary>
+    Function MakeAsc(ByVal sName As String, ByVal ParamArray sLines() As String) As String
+        Dim sFile As String = IO.Path.Combine(Folder, sName & ".asc")
+        IO.File.WriteAllLines(sFile, sLines)
+        Return sFile
+    End Function
+
+    ''' <summary>Taps the overview grid's cell of a slice, which loads that slice.</summary>
+    Sub TapOverview(ByVal iSlice As Integer)
+        Run(Sub() Tap(formGPSMain.fOverview, ((iSlice - 1) Mod ImageCols) * StepCol + StepCol \ 2, ((iSlice - 1) \ ImageCols) * StepRow + StepRow \ 2))
+    End Sub
 End Module
 
 ''' <summary>Runs StartTests first, while the program is as it started, and ExitTests last, since File > Exit ends it.</summary>
@@ -131,3 +159,44 @@ Public Class StartFirstExitLast
         Return testCollections.OrderBy(Function(c) If(c.DisplayName.EndsWith(".StartTests"), 0, If(c.DisplayName.EndsWith(".ExitTests"), 2, 1)))
     End Function
 End Class
+
+''' <summary>What the program left in its files.</summary>
+Module JobData
+    ''' <summary>The rows a query finds in a job file, each as column name and value.</summary>
+    Function Rows(ByVal sJob As String, ByVal sSql As String) As List(Of Dictionary(Of String, Object))
+        Dim lst As New List(Of Dictionary(Of String, Object))
+        Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & sJob)
+            cn.Open()
+            Using rd = New Mono.Data.Sqlite.SqliteCommand(sSql, cn).ExecuteReader()
+                While rd.Read()
+                    lst.Add(Enumerable.Range(0, rd.FieldCount).ToDictionary(Function(i) rd.GetName(i), Function(i) rd.GetValue(i)))
+                End While
+            End Using
+        End Using
+        Return lst
+    End Function
+
+    ''' <summary>
+    ''' The quad O45111E5 in QuadPath (Defaults.txt): a 2 by 2 mosaic of 505 by 700 pixel tiles,
+    ''' 10 m pixels from E 451000, N 5052600, each tile a plain colour of its own.
+    ''' </summary>
+    Function MakeQuad() As String
+        Dim sDir As String = "/My Documents/Quads/O45111E5"
+        IO.Directory.CreateDirectory(sDir)
+        IO.File.WriteAllText("/My Documents/Quads/O45111E5.pcq", "Datum=NAD83" & vbLf & "UTM_Zone=12" & vbLf & "cols=2" & vbLf & "rows=2" & vbLf & String.Concat(Enumerable.Repeat("505,700" & vbLf, 4)))
+        IO.File.WriteAllText(sDir & "/O45111E5.tfw", "10" & vbLf & "0" & vbLf & "0" & vbLf & "-10" & vbLf & "451000" & vbLf & "5052600" & vbLf)
+        For i As Integer = 1 To 4
+            Using bmp As New Bitmap(505, 700)
+                Using g As Graphics = Graphics.FromImage(bmp)
+                    g.Clear(TileColor(i))
+                End Using
+                bmp.Save(sDir & "/O45111E5_" & i & ".png", Imaging.ImageFormat.Png)
+            End Using
+        Next
+        Return "/My Documents/Quads/O45111E5.pcq"
+    End Function
+
+    Function TileColor(ByVal i As Integer) As Color
+        Return {Color.LightYellow, Color.LightBlue, Color.LightGreen, Color.LightPink}(i - 1)
+    End Function
+End Module

@@ -51,5 +51,8 @@ Public Class GpsTests
                Assert.False(CType(formViewSats.Game1.Sprites(2), DaltaDex.ASprite.Sprite).IsActive)
                Assert.Equal("1 Sats.", formViewSats.LSats.Text)
            End Sub)
+        Run(Sub() formGPSMain.MenuItem25.PerformClick())
+        Assert.Equal({"Start GPS", "GPS Off"}, Ui(Function() {formGPSMain.MenuItem25.Text, formGPS.lComStatus.Text}))
+        Assert.False(FlashOverride)
     End Sub
 End Class
