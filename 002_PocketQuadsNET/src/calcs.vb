@@ -43,7 +43,7 @@ Module Calcs
             If l = 0 Then
                 strSec = strSec & ".00000"
             ElseIf l > 0 Then
-                i = Len(strSec) - l - 1
+                i = Len(strSec) - l
                 If i > 0 And i < 5 Then
                     strT.Append("0"c, 5 - i)
                     strSec = strSec & strT.ToString

@@ -110,11 +110,34 @@ Module App
 
     ''' <summary>A tap on a control: the stylus goes down and comes up at one spot.</summary>
     Sub Tap(ByVal ctl As Control, ByVal x As Integer, ByVal y As Integer)
-        Dim e As New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
-        For Each sName As String In {"OnMouseDown", "OnMouseUp"}
-            GetType(Control).GetMethod(sName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {e})
+        Mouse(ctl, x, y, "Down", "Up")
+    End Sub
+
+    ''' <summary>Raises a control's mouse events, such as "Down", "Move" and "Up", at one spot.</summary>
+    Sub Mouse(ByVal ctl As Control, ByVal x As Integer, ByVal y As Integer, ByVal ParamArray sEvents() As String)
+        For Each sEvent As String In sEvents
+            GetType(Control).GetMethod("OnMouse" & sEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
         Next
     End Sub
+
+    ''' <summary>A click on a control, which also ticks or clears a check box.</summary>
+    Sub Click(ByVal ctl As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>A key pressed on the main window.</summary>
+    Sub Key(ByVal k As Keys)
+        Run(Sub() GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(formGPSMain, {New KeyEventArgs(k)}))
+    End Sub
+
+    ''' <summary>The map's scroll offsets.</summary>
+    Function Offsets() As Integer()
+        Return Ui(Function()
+                      Dim x, y As Integer
+                      formGPSMain.Game1.DrawBackgroundScrollGetOffsets(x, y)
+                      Return {x, y}
+                  End Function)
+    End Function
 
     ''' <summary>A new, empty job, made with File > New File.</summary>
     Function NewJob(ByVal sName As String) As String
