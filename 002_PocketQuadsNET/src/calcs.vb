@@ -29,7 +29,7 @@ Module Calcs
         If intDeg = 360 Then intDeg = 0
         strDeg = intDeg: strMin = intMin
         dblSec = CDbl(FormatNumber(dblSec, afxLng, TriState.UseDefault, TriState.UseDefault, TriState.False))
-        strSec = dblSec
+        strSec = FormatNumber(dblSec, afxLng, TriState.UseDefault, TriState.UseDefault, TriState.False)
         ' Degrees are padded with spaces to a width of three.
         If Len(strDeg) = 1 Then strDeg = "  " & strDeg
         If Len(strDeg) = 2 Then strDeg = " " & strDeg

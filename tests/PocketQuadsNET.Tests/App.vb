@@ -172,6 +172,21 @@ Module App
     Sub TapOverview(ByVal iSlice As Integer)
         Run(Sub() Tap(formGPSMain.fOverview, ((iSlice - 1) Mod ImageCols) * StepCol + StepCol \ 2, ((iSlice - 1) \ ImageCols) * StepRow + StepRow \ 2))
     End Sub
+
+    ''' <summary>A click on a toolbar button, which also pushes or releases a toggle button.</summary>
+    Sub ToolbarClick(ByVal btn As ToolBarButton)
+        Run(Sub()
+                btn.Pushed = Not btn.Pushed
+                GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(formGPSMain.ToolBar1, {New ToolBarButtonClickEventArgs(btn)})
+            End Sub)
+    End Sub
+
+    ''' <summary>GPS > GPS Data Test, playing back \My Documents\GPSTest.txt over the quad O45111E5.</summary>
+    Sub StartPlayback(ByVal ParamArray sLines() As String)
+        IO.File.WriteAllLines("/My Documents/GPSTest.txt", sLines)
+        MakeQuad()
+        Run(Sub() formGPSMain.MenuItem29.PerformClick(), "Yes")
+    End Sub
 End Module
 
 ''' <summary>Runs StartTests first, while the program is as it started, and ExitTests last, since File > Exit ends it.</summary>

@@ -25,14 +25,20 @@ Public Class GpsTests
     <Fact>
     Public Sub NmeaFixesReachTheGpsWindowAndTheMap()
         NewJob("Gps")
-        Run(Sub() formGPSMain.MenuItem26.PerformClick())
+        MakeQuad()
+        Run(Sub()
+                CurrentQuad = ""
+                formGPSMain.MenuItem26.PerformClick()
+            End Sub)
         Dim sFix As String = Nmea("GPGGA,120000.00,4533.0000,N,11133.6000,W,1,08,1.0,1500.0,M,0.0,M,,") &
             Nmea("GPGSA,A,3,05,07,,,,,,,,,,,2.0,1.0,1.5") &
             Nmea("GPRMC,120000.00,A,4533.0000,N,11133.6000,W,10.0,90.0,151226,12.5,E,A") &
             Nmea("GPGSV,1,1,02,05,45,090,40,07,30,180,00")
         Run(Sub() formGPS.objParser.ReadNmea(sFix))
-        Wait(Function() gDisplayGPS)
-        Run(Sub() formGPS.objParser.ReadNmea(sFix))
+        Wait(Function()
+                 If gDisplayGPS Then Run(Sub() formGPS.objParser.ReadNmea(sFix))
+                 Return Ui(Function() CurrentQuad = "O45111E5" AndAlso ImageIndex = 4 AndAlso sprX.X = 16 AndAlso sprX.Y = 133)
+             End Function)
         Ui(Sub()
                Assert.Equal("Stop GPS", formGPSMain.MenuItem25.Text)
                Assert.Equal(" 45°33'00.00000""", formGPS.txtLatitude.Text)
@@ -51,7 +57,12 @@ Public Class GpsTests
                Assert.False(CType(formViewSats.Game1.Sprites(2), DaltaDex.ASprite.Sprite).IsActive)
                Assert.Equal("1 Sats.", formViewSats.LSats.Text)
            End Sub)
-        Run(Sub() formGPSMain.MenuItem25.PerformClick())
+        Run(Sub() formGPSMain.MenuItem27.PerformClick())
+        Assert.True(Ui(Function() formViewSats.Visible))
+        Run(Sub()
+                formViewSats.Hide()
+                formGPSMain.MenuItem25.PerformClick()
+            End Sub)
         Assert.Equal({"Start GPS", "GPS Off"}, Ui(Function() {formGPSMain.MenuItem25.Text, formGPS.lComStatus.Text}))
         Assert.False(FlashOverride)
     End Sub
