@@ -183,8 +183,8 @@ Module App
 
     ''' <summary>GPS > GPS Data Test, playing back \My Documents\GPSTest.txt over the quad O45111E5.</summary>
     Sub StartPlayback(ByVal ParamArray sLines() As String)
-        IO.File.WriteAllLines("/My Documents/GPSTest.txt", sLines)
         MakeQuad()
+        IO.File.WriteAllLines("/My Documents/GPSTest.txt", sLines)
         Run(Sub() formGPSMain.MenuItem29.PerformClick(), "Yes")
     End Sub
 End Module
