@@ -59,6 +59,16 @@ Module App
     ''' there is none). Returns the text each dialog showed.
     ''' </summary>
     Function Run(ByVal action As Action, ParamArray answers() As String) As List(Of String)
+        Return Drive(action, 0, answers)
+    End Function
+
+    ''' <summary>Answers the dialogs the program opens by itself, from a timer, as Run does.</summary>
+    Function Await(ParamArray answers() As String) As List(Of String)
+        Return Drive(Sub()
+                     End Sub, answers.Length, answers)
+    End Function
+
+    Private Function Drive(ByVal action As Action, ByVal iDialogs As Integer, ByVal answers() As String) As List(Of String)
         Dim shown As New List(Of String), answered As New HashSet(Of Form)
         Dim err As Exception = Nothing, bDone As Boolean
         formSplash.BeginInvoke(Sub()
@@ -71,7 +81,7 @@ Module App
                                End Sub)
         Wait(Function()
                  Dim btn As Button = Nothing
-                 If Not bDone Then
+                 If Not bDone OrElse shown.Count < iDialogs Then
                      Ui(Sub()
                             Dim dlg As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not answered.Contains(f))
                             If dlg Is Nothing Then Return
@@ -83,7 +93,7 @@ Module App
                  End If
                  ' The click may open another dialog, so it is not waited for.
                  If btn IsNot Nothing Then formSplash.BeginInvoke(New Action(AddressOf btn.PerformClick))
-                 Return bDone
+                 Return bDone AndAlso shown.Count >= iDialogs
              End Function, 120)
         If err IsNot Nothing Then Throw New Exception(err.Message, err)
         Return shown

@@ -80,6 +80,11 @@ Public Class MapTests
         Assert.Equal({"50,300,250,300,3", "250,300,250,500,3"}, lines.Select(Function(l) String.Join(",", l("FromX"), l("FromY"), l("ToX"), l("ToY"), l("Layer"))))
         Assert.Equal(Color.Black.ToArgb, MapPixel(150, 300))
         Assert.Equal(Color.Black.ToArgb, MapPixel(250, 400))
+
+        TapOverview(2)
+        Assert.Equal(TileColor(2).ToArgb, MapPixel(150, 300))
+        TapOverview(1)
+        Assert.Equal({Color.Black.ToArgb, Color.Black.ToArgb, Color.Black.ToArgb}, {MapPixel(100, 120), MapPixel(150, 300), MapPixel(250, 400)})
     End Sub
 
     <Fact>
@@ -92,5 +97,14 @@ Public Class MapTests
         Assert.Equal({"5050000.000", "453000.000", " 45°36'07.03384""", "111°36'09.63004"""}, Ui(Function() {formGPSMain.LTapDataNorth.Text, formGPSMain.LTapDataEast.Text, formGPSMain.LTapDataLat.Text, formGPSMain.LTapDataLong.Text}))
         Run(Sub() formGPSMain.MenuItem42.PerformClick())
         Assert.False(Ui(Function() formGPSMain.fTapData.Visible))
+    End Sub
+    <Fact>
+    Public Sub LoadQuadSheetRefusesAnIncompleteSheetAndReportsAMissingWorldFile()
+        NewJob("BadQuad")
+        Dim sBad As String = IO.Path.Combine(Folder, "Bad.pcq"), sNoWorld As String = IO.Path.Combine(Folder, "NoWorld.pcq")
+        IO.File.WriteAllText(sBad, "cols=2" & vbLf & "rows=2" & vbLf & "505,700" & vbLf & "505,700" & vbLf & "505,700" & vbLf)
+        IO.File.WriteAllText(sNoWorld, "cols=1" & vbLf & "rows=1" & vbLf & "505,700" & vbLf)
+        Assert.Equal({"Open", "Invalid Image(s) or Image(s) missing!"}, Run(Sub() formGPSMain.MenuItem2.PerformClick(), sBad, "OK"))
+        Assert.Equal({"Open", "Error reading World file."}, Run(Sub() formGPSMain.MenuItem2.PerformClick(), sNoWorld, "OK"))
     End Sub
 End Class

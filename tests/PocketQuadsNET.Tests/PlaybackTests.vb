@@ -114,4 +114,19 @@ Public Class PlaybackTests
         Assert.Equal({"Go", "False"}, Ui(Function() {formGPSMain.cGo.Text, CStr(formGPSMain.fStakeout.Visible)}))
         Assert.Empty(Errors)
     End Sub
+    <Fact>
+    Public Sub AMissingQuadStopsTheGpsWhenSettingsSaySo()
+        NewJob("NoQuad")
+        Run(Sub()
+                formSettings.cbStopNoQuad.Checked = True
+                CurrentQuad = ""
+            End Sub)
+        StartPlayback("45.55,-111.56")
+        Dim shown = Await("OK")
+        Run(Sub() formSettings.cbStopNoQuad.Checked = False)
+        Assert.Equal("The Quad Sheet " & vbCrLf & "/My Documents/Quads/.pcq" & vbCrLf & "could not be found." & vbCrLf & "GPS has been stopped.", shown.Single)
+        Assert.False(Ui(Function() formGPSMain.MenuItem29.Checked OrElse formGPSMain.GPSTestTimer.Enabled OrElse GPSOn))
+        Assert.Equal({"GPS Off", "Start GPS"}, Ui(Function() {formGPS.lComStatus.Text, formGPSMain.MenuItem25.Text}))
+        Run(Sub() formGPSMain.MenuItem29.PerformClick())
+    End Sub
 End Class
