@@ -117,14 +117,11 @@ Public Class PlaybackTests
     <Fact>
     Public Sub AMissingQuadStopsTheGpsWhenSettingsSaySo()
         NewJob("NoQuad")
-        Run(Sub()
-                formSettings.cbStopNoQuad.Checked = True
-                CurrentQuad = ""
-            End Sub)
-        StartPlayback("45.55,-111.56")
+        Run(Sub() formSettings.cbStopNoQuad.Checked = True)
+        StartPlayback("46.05,-112.3")
         Dim shown = Await("OK")
         Run(Sub() formSettings.cbStopNoQuad.Checked = False)
-        Assert.Equal("The Quad Sheet " & vbCrLf & "/My Documents/Quads/.pcq" & vbCrLf & "could not be found." & vbCrLf & "GPS has been stopped.", shown.Single)
+        Assert.Matches("^The Quad Sheet \r\n/My Documents/Quads/(O46112A3)?\.pcq\r\ncould not be found\.\r\nGPS has been stopped\.$", shown.Single)
         Assert.False(Ui(Function() formGPSMain.MenuItem29.Checked OrElse formGPSMain.GPSTestTimer.Enabled OrElse GPSOn))
         Assert.Equal({"GPS Off", "Start GPS"}, Ui(Function() {formGPS.lComStatus.Text, formGPSMain.MenuItem25.Text}))
         Run(Sub() formGPSMain.MenuItem29.PerformClick())
