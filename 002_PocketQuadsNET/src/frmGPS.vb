@@ -84,6 +84,9 @@ Public Class frmGPS
     End Sub
 
     Private Sub frmGPS_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        ' The window's X only hides the form, as on the Pocket PC; EndMyApp disposes it.
+        e.Cancel = True
+        Hide()
     End Sub
 
     'adjust for receipt of gps location changes

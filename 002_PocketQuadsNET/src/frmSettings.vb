@@ -126,4 +126,12 @@ Public Class frmSettings
 
     End Sub
 
+    ''' <summary>
+    ''' The window's X only hides the form, as on the Pocket PC, so its menu can show it again.
+    ''' EndMyApp disposes it.
+    ''' </summary>
+    Private Sub frmSettings_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        e.Cancel = True
+        Hide()
+    End Sub
 End Class

@@ -69,7 +69,12 @@ Public Class MapToolsTests
     <Fact>
     Public Sub SettingsChooseTheZonesUnitsTapRadiusRefreshRateAndQuadLoading()
         NewJobOnQuad("Settings")
-        Run(Sub() formGPSMain.MenuItem13.PerformClick())
+        Run(Sub()
+                formGPSMain.MenuItem13.PerformClick()
+                formSettings.Close()
+                formGPSMain.MenuItem13.PerformClick()
+            End Sub)
+        Assert.True(Ui(Function() formSettings.Visible AndAlso formSettings.Combo2.Items.Count = 64))
         Run(Sub() formSettings.Combo3.SelectedIndex = 2)
         Assert.Equal({"3", ""}, {CStr(EngMet), CurrentQuad})
         Run(Sub() formGPSMain.MenuItem2.PerformClick(), MakeQuad())
