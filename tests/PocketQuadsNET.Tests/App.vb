@@ -197,6 +197,17 @@ Module App
         IO.File.WriteAllLines("/My Documents/GPSTest.txt", sLines)
         Run(Sub() formGPSMain.MenuItem29.PerformClick(), "Yes")
     End Sub
+
+    ''' <summary>Once the DMS keypad shows, types the digits on it and presses Go.</summary>
+    Sub Keypad(ByVal sDigits As String)
+        Wait(Function() Ui(Function() formUtilities.fDMSEntry.Visible))
+        Run(Sub()
+                For Each c As Char In sDigits
+                    CType(GetType(frmUtilities).GetProperty("t" & c, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(formUtilities), Button).PerformClick()
+                Next
+                formUtilities.cDMSGo.PerformClick()
+            End Sub)
+    End Sub
 End Module
 
 ''' <summary>Runs StartTests first, while the program is as it started, and ExitTests last, since File > Exit ends it.</summary>

@@ -54,13 +54,7 @@ Public Class EnterPointTests
                 formGPSMain.cbDMS.Checked = True
                 formGPSMain.NorthingIn.Focus()
             End Sub)
-        Wait(Function() Ui(Function() formUtilities.fDMSEntry.Visible))
-        Run(Sub()
-                For Each btn As Button In {formUtilities.t4, formUtilities.t5, formUtilities.t3, formUtilities.t3, formUtilities.t3, formUtilities.t6}
-                    btn.PerformClick()
-                Next
-                formUtilities.cDMSGo.PerformClick()
-            End Sub)
+        Keypad("453336")
         Wait(Function() Ui(Function() formGPSMain.NorthingIn.Text) = "45.56")
         Ui(Sub() formGPSMain.oNorthEast.Checked = True)
     End Sub

@@ -40,13 +40,7 @@ Public Class UtilitiesAboutTests
                 formUtilities.cbDMS.Checked = True
                 formUtilities.tLat.Focus()
             End Sub)
-        Wait(Function() Ui(Function() formUtilities.fDMSEntry.Visible))
-        Run(Sub()
-                For Each btn As Button In {formUtilities.t4, formUtilities.t5, formUtilities.t3, formUtilities.t0, formUtilities.t3, formUtilities.t6}
-                    btn.PerformClick()
-                Next
-                formUtilities.cDMSGo.PerformClick()
-            End Sub)
+        Keypad("453036")
         Assert.Equal({"45.51", "False"}, Ui(Function() {formUtilities.tLat.Text, CStr(formUtilities.fDMSEntry.Visible)}))
 
         Run(Sub()
