@@ -191,13 +191,15 @@ Public Class GameWindow
     '
     Dim graphDraw As Graphics
     Dim graphCopy As Graphics
+    Dim iWidth As Integer = If(bStretch, m_iBoundsWidth, bmp.Width)
+    Dim iHeight As Integer = If(bStretch, m_iBoundsHeight, bmp.Height)
 
     m_bmBackground.Dispose()
-    m_bmBackground = New Bitmap(bmp.Width, bmp.Height)
+    m_bmBackground = New Bitmap(iWidth, iHeight)
 
     If m_HasCopy Then
       m_bmBGCopy.Dispose()
-      m_bmBGCopy = New Bitmap(bmp.Width, bmp.Height)
+      m_bmBGCopy = New Bitmap(iWidth, iHeight)
     End If
 
     graphDraw = Graphics.FromImage(m_bmBackground)
@@ -222,8 +224,8 @@ Public Class GameWindow
       graphCopy.Dispose()
     End If
 
-    m_BackWidth = bmp.Width
-    m_BackHeight = bmp.Height
+    m_BackWidth = iWidth
+    m_BackHeight = iHeight
 
     'Copy the thing to the background:
     If bStretch = True Then
@@ -381,7 +383,7 @@ Public Class GameWindow
         '
         If sprCheck.X + sprCheck.Width >= m_iBoundsWidth And sprCheck.Y + sprCheck.Height >= m_iBoundsHeight Then
             RaiseEvent SpriteCollisionEdge(sprCheck, 2)
-        ElseIf sprCheck.X <= 0 And sprCheck.Y >= 0 Then
+        ElseIf sprCheck.X <= 0 And sprCheck.Y + sprCheck.Height >= m_iBoundsHeight Then
             RaiseEvent SpriteCollisionEdge(sprCheck, 4)
         ElseIf sprCheck.X <= 0 And sprCheck.Y < 0 Then
             RaiseEvent SpriteCollisionEdge(sprCheck, 6)

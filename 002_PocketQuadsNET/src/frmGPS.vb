@@ -506,9 +506,11 @@ Public Class frmGPS
     End Sub
 
     ''' <summary>
-    ''' Leaving this form always brings the main form back to the front.
+    ''' Leaving this form while it shows brings the main form back to the front.
     ''' </summary>
     Private Sub frmGPS_Deactivate(sender As Object, e As System.EventArgs) Handles MyBase.Deactivate
+        ' Hidden for the sky view, the window leaves that one in front.
+        If Not Visible Then Exit Sub
         formGPSMain.Show()
         formGPSMain.BringToFront()
 

@@ -72,6 +72,7 @@ Partial Public Class frmGPSMain
                 formViewPoints = New frmViewPoints
             End If
             formViewPoints.Show()
+            formViewPoints.BringToFront()
         End If
     End Sub
 
@@ -152,17 +153,19 @@ Partial Public Class frmGPSMain
         MyPath = DaltaDex.ASprite.Utility.AppPath()
 
         'Load game screen
+        ' Above the toolbar the map has the Pocket PC's screen, 240 by 268.
+        Me.ClientSize = New System.Drawing.Size(240, 268 + ToolBar1.Height)
         Game1 = New DaltaDex.ASprite.GameWindow
-        ' Game1 covers the whole form. Menu handlers hide it while a dialog or panel is up and
-        ' show it again on every path.
+        ' Game1 covers the form above the toolbar. Menu handlers hide it while a dialog or panel is
+        ' up and show it again on every path.
         Me.Controls.Add(Game1)
         With Game1
-            .Size = New System.Drawing.Size(Me.Width, Me.Height)
+            .Size = New System.Drawing.Size(Me.ClientSize.Width, Me.ClientSize.Height - ToolBar1.Height)
             .Left = 0
             .Top = 0
-            .DrawInit(Me, Me.Width, Me.Height, False, False)
-            BackgroundW = Me.Width
-            BackgroundH = Me.Height
+            .DrawInit(Me, .Width, .Height, False, False)
+            BackgroundW = .Width
+            BackgroundH = .Height
         End With
         Dim bmImage As New Bitmap(MyPath & IO.Path.DirectorySeparatorChar & "PQNetBackground.png")
         Game1.DrawBackgroundImage(bmImage, 0, 0, True)
@@ -815,6 +818,7 @@ Partial Public Class frmGPSMain
             formSettings = New frmSettings
         End If
         formSettings.Show()
+        formSettings.BringToFront()
     End Sub
 
     Private Sub MenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem15.Click
@@ -826,6 +830,7 @@ Partial Public Class frmGPSMain
                 formLayers = New frmLayers
             End If
             formLayers.Show()
+            formLayers.BringToFront()
         End If
     End Sub
 
@@ -838,6 +843,7 @@ Partial Public Class frmGPSMain
                 formLineSettings = New frmLineSettings
             End If
             formLineSettings.Show()
+            formLineSettings.BringToFront()
         End If
     End Sub
 
@@ -849,6 +855,7 @@ Partial Public Class frmGPSMain
                 formUtilities = New frmUtilities
             End If
             formUtilities.Show()
+            formUtilities.BringToFront()
         End If
     End Sub
 

@@ -604,7 +604,8 @@ Partial Public Class frmGPSMain
 
     Private Sub Game1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Game1.MouseMove
 
-        If ImageNameClipped = "" Then Exit Sub
+        ' A mouse also moves with no button held; only a drag pans.
+        If ImageNameClipped = "" Or e.Button = MouseButtons.None Then Exit Sub
 
         If btn4Dir.Pushed Then
             ' Scroll using the stylus
@@ -685,6 +686,18 @@ Partial Public Class frmGPSMain
 #End Region
 
 #Region "GPS Arrow keys - Panning the image"
+
+    ''' <summary>
+    ''' Windows Forms takes the arrow keys to move the focus before any KeyDown, so they are handed
+    ''' to frmGPSMain_KeyDown here. A text box that has the focus keeps them.
+    ''' </summary>
+    Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+        If keyData >= Keys.Left And keyData <= Keys.Down Then
+            OnKeyDown(New KeyEventArgs(keyData))
+            Return True
+        End If
+        Return MyBase.ProcessDialogKey(keyData)
+    End Function
 
     Private Sub frmGPSMain_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles MyBase.KeyDown
         Select Case e.KeyValue

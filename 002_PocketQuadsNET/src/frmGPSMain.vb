@@ -18,8 +18,6 @@ Partial Public Class frmGPSMain
         'This call is required by the Windows Form Designer.
         InitializeComponent()
 
-        ' The arrow keys reach frmGPSMain_KeyDown while a control on the form has the focus.
-        Me.KeyPreview = True
         ' The toolbar sits at the foot of the window, as on the Pocket PC, where the overview and the
         ' other panels at the top of the map leave it free.
         Me.ToolBar1.Dock = DockStyle.Bottom

@@ -31,4 +31,16 @@ Public Class frmSplash
         formGPSMain.Show()
         formGPSMain.BringToFront()
     End Sub
+
+    ''' <summary>
+    ''' The window's X hides it and the main window goes on, as OK does. EndMyApp closes it once the
+    ''' main window is gone.
+    ''' </summary>
+    Private Sub frmSplash_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        If formGPSMain Is Nothing Then Return
+        e.Cancel = True
+        Hide()
+        formGPSMain.Show()
+        formGPSMain.BringToFront()
+    End Sub
 End Class

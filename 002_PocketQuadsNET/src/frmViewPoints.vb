@@ -119,8 +119,11 @@ Partial Public Class frmViewPoints
         ' When nothing matches, the form stays on the last record.
         If bFound = True Then
             ShowMessage(ans & " found.", 1)
+            tLat.Text = DMS(Val(Files.dbRSPoints.Fields("GPSLat").ToString))
+            tLong.Text = DMS(Val(Files.dbRSPoints.Fields("GPSLong").ToString))
             Me.IsDeleted()
             ShowPosition()
+            Waypoint()
         Else
             ShowMessage(ans & " not found.", 1)
         End If

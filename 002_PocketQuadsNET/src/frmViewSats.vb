@@ -98,6 +98,8 @@ Public Class frmViewSats
     End Sub
 
     Private Sub frmViewSats_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Deactivate
+        ' Hidden for the GPS window, the sky view leaves that one in front.
+        If Not Visible Then Exit Sub
         Globals.formGPSMain.Show()
         Globals.formGPSMain.BringToFront()
     End Sub

@@ -11,7 +11,7 @@ Module modGPSTesting
         Dim dbExists As Boolean
         dbExists = System.IO.File.Exists(FileName)
         If dbExists = False Then
-            ShowMessage("GPSTest.txt file not found.", -1)
+            ShowMessage("GPSTest.txt file not found.", 2)
             Exit Function
         End If
         fsGPSTest = New System.IO.FileStream(FileName, System.IO.FileMode.Open)

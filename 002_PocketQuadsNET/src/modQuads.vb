@@ -978,6 +978,8 @@ LeaveFunction:
     End Function
 
     Public Sub RecordPoint()
+        gKeepFont = "Tahoma"
+        gKeepPoints = CLng(formGPSMain.cmbSize.GetItemText(formGPSMain.cmbSize.Items(formGPSMain.cmbSize.SelectedIndex)))
         If formGPSMain.oTime.Checked = True Then
             ' RecordNow is cleared here so each set of the flag stores a single point.
             If RecordNow = True Then

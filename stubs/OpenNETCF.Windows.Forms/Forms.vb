@@ -9,6 +9,20 @@ End Class
 ''' <summary>Plays a WAV file: SoundLocation, Play and PlaySync.</summary>
 Public Class SoundPlayer
     Inherits System.Media.SoundPlayer
+
+    Private Shared ReadOnly Playing As New Object
+
+    ''' <summary>Returns at once; the sound plays after any other, never two at a time.</summary>
+    Public Shadows Sub Play()
+        Dim t As New Threading.Thread(AddressOf PlaySync) With {.IsBackground = True}
+        t.Start()
+    End Sub
+
+    Public Shadows Sub PlaySync()
+        SyncLock Playing
+            MyBase.PlaySync()
+        End SyncLock
+    End Sub
 End Class
 
 ''' <summary>Picks a colour: Color, CustomColors and ShowDialog.</summary>

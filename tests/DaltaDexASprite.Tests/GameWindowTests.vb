@@ -72,6 +72,7 @@ Public Class GameWindowTests
         End Using
         gw.DrawBackgroundImage(bmpSmall, 0, 0, True)
         Assert.Equal(Color.Lime.ToArgb, BackBuffer(gw).GetPixel(20, 15).ToArgb)
+        Assert.Equal(Color.Lime.ToArgb, Background(gw).GetPixel(20, 15).ToArgb)
     End Sub
 
     <Fact>
@@ -86,8 +87,11 @@ Public Class GameWindowTests
         Dim sprA As New Sprite(Strip(8, 1, Color.Red), 0, 0, 1, 8, 8, 1)
         Dim sprB As New Sprite(Strip(8, 1, Color.Lime), 0, 0, 1, 8, 8, 1)
         Dim sprC As New Sprite(Strip(8, 1, Color.Blue), 0, 0, 1, 8, 8, 1)
+        Dim sprD As New Sprite(Strip(8, 1, Color.Blue), 0, 0, 1, 8, 8, 1)
+        Dim sprE As New Sprite(Strip(8, 1, Color.Blue), 0, 0, 1, 8, 8, 1)
         sprA.X = 10 : sprA.Y = 10 : sprB.X = 14 : sprB.Y = 10 : sprC.X = 60 : sprC.Y = 20
-        gw.SpriteAdd(sprA) : gw.SpriteAdd(sprB) : gw.SpriteAdd(sprC)
+        sprD.X = -2 : sprD.Y = 20 : sprE.X = -2 : sprE.Y = 44
+        gw.SpriteAdd(sprA) : gw.SpriteAdd(sprB) : gw.SpriteAdd(sprC) : gw.SpriteAdd(sprD) : gw.SpriteAdd(sprE)
         Dim hits As New List(Of String)
         AddHandler gw.SpriteCollision, Sub(s1, s2, x, y) hits.Add("hit " & x & "," & y)
         AddHandler gw.SpriteCollisionEdge, Sub(s, iEdge) hits.Add("edge " & s.X & " " & iEdge)
@@ -98,7 +102,7 @@ Public Class GameWindowTests
         onMouseDown.Invoke(gw, {New MouseEventArgs(MouseButtons.Left, 1, 15, 12, 0)})
         onMouseDown.Invoke(gw, {New MouseEventArgs(MouseButtons.Left, 1, 10, 12, 0)})
 
-        Assert.Equal({"hit 16,14", "hit 16,14", "edge 60 1", "click 10 15,12", "click 14 15,12"}, hits.ToArray)
+        Assert.Equal({"hit 16,14", "hit 16,14", "edge 60 1", "edge -2 5", "edge -2 4", "click 10 15,12", "click 14 15,12"}, hits.ToArray)
     End Sub
 
     <Fact>

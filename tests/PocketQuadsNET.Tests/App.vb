@@ -135,9 +135,26 @@ Module App
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
     End Sub
 
-    ''' <summary>A key pressed on the main window.</summary>
+    ''' <summary>The pointer moves over a control with no button held, as its window receives it.</summary>
+    Sub Hover(ByVal ctl As Control, ByVal x As Integer, ByVal y As Integer)
+        WndProc(ctl, Message.Create(ctl.Handle, &H200, IntPtr.Zero, New IntPtr(y << 16 Or x)))
+    End Sub
+
+    ''' <summary>
+    ''' A key pressed on the main window, as the message loop hands it on: to the key processing
+    ''' of the control that has the focus, then to that control if it is left over.
+    ''' </summary>
     Sub Key(ByVal k As Keys)
-        Run(Sub() GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(formGPSMain, {New KeyEventArgs(k)}))
+        Run(Sub()
+                Dim ctl As Control = If(formGPSMain.ActiveControl, formGPSMain)
+                Dim m As Message = Message.Create(ctl.Handle, &H100, New IntPtr(k), IntPtr.Zero)
+                If ctl.PreProcessControlMessage(m) <> PreProcessControlState.MessageProcessed Then WndProc(ctl, m)
+            End Sub)
+    End Sub
+
+    ''' <summary>A window message handed to a control's window procedure.</summary>
+    Sub WndProc(ByVal ctl As Control, ByVal m As Message)
+        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {m})
     End Sub
 
     ''' <summary>The map's scroll offsets.</summary>

@@ -21,6 +21,12 @@ Public Class ImportExportTests
         TapOverview(4)
         Assert.Equal(TileColor(4).ToArgb, MapPixel(24, 140))
         Run(Sub() formGPSMain.MenuItem41.PerformClick())
+
+        ' Each stored point plays its sound, and twenty of them end the program if two play at once.
+        Dim sMany() As String = Enumerable.Range(1, 20).Select(Function(i) "M" & i & ",5044203.88,456287.745,1500,TREE").ToArray
+        Assert.StartsWith("Import Report" & vbCrLf & "20 stored.", Run(Sub() formGPSMain.MenuItem6.PerformClick(), MakeAsc("Many", sMany), "OK").Last)
+        Threading.Thread.Sleep(3000)
+        Assert.True(App.Running)
     End Sub
 
     <Fact>

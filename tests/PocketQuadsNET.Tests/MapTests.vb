@@ -37,6 +37,14 @@ Public Class MapTests
             End Sub)
         Dim iEdge() As Integer = {CInt(ImageW - BackgroundW), CInt(ImageH - BackgroundH)}
         Assert.Equal(iEdge, Offsets())
+        Ui(Sub()
+               With formGPSMain
+                   Assert.True(iEdge(0) + Math.Min(.Game1.Right, .ClientSize.Width) >= ImageW)
+                   Assert.True(iEdge(1) + Math.Min(.Game1.Bottom, .ToolBar1.Top) >= ImageH)
+                   Assert.True(.tInfo.Top + .tInfo.Font.Height <= .ToolBar1.Top)
+                   .ActiveControl = .Game1
+               End With
+           End Sub)
         Key(Keys.Left)
         Key(Keys.Up)
         Assert.Equal({iEdge(0) - 10, iEdge(1) - 10}, Offsets())
@@ -92,6 +100,8 @@ Public Class MapTests
         NewJobOnQuad("TapData")
         Run(Sub()
                 formGPSMain.MenuItem42.PerformClick()
+                formGPSMain.btn4Dir.Pushed = True
+                Hover(formGPSMain.Game1, 150, 200)
                 Tap(formGPSMain.Game1, 200, 260)
             End Sub)
         Assert.Equal({"5050000.000", "453000.000", " 45°36'07.03384""", "111°36'09.63004"""}, Ui(Function() {formGPSMain.LTapDataNorth.Text, formGPSMain.LTapDataEast.Text, formGPSMain.LTapDataLat.Text, formGPSMain.LTapDataLong.Text}))

@@ -14,6 +14,9 @@ Public Class PlaybackTests
     <Fact>
     Public Sub GpsDataTestLoadsTheQuadAndSliceCentresTheMapAndDropsBreadCrumbs()
         NewJob("Playback")
+        IO.File.Delete("/My Documents/GPSTest.txt")
+        Assert.Equal("GPSTest.txt file not found.", Run(Sub() formGPSMain.MenuItem29.PerformClick(), "Yes", "OK").Last)
+        Assert.False(Ui(Function() formGPSMain.MenuItem29.Checked OrElse GPSOn))
         Run(Sub() formLineSettings.cbBreadCrumbs.Checked = True)
         StartPlayback(LatLong(5042100, 451240))
         Assert.True(Ui(Function() formGPSMain.MenuItem29.Checked AndAlso GPSOn))
@@ -36,6 +39,8 @@ Public Class PlaybackTests
         Dim sJob As String = NewJob("Recorder")
         StartPlayback("45.55,-111.56")
         Run(Sub()
+                ' As in a run where recording comes first.
+                gKeepPoints = 0
                 formGPSMain.MenuItem28.PerformClick()
                 formGPSMain.cRecord.PerformClick()
             End Sub)
@@ -61,7 +66,9 @@ Public Class PlaybackTests
             Assert.Equal(5044203.88, CDbl(r("North")), 3)
             Assert.Equal(456287.745, CDbl(r("East")), 3)
             Assert.Equal("GPS Point", r("FCode"))
+            Assert.Equal(Ui(Function() formGPSMain.cmbSize.Text), CStr(r("Points")))
         Next
+        TapOverview(CInt(rs(0)("Slice")))
         Assert.Equal({"1", "2"}, rs.Take(2).Select(Function(r) r("MyText")))
         Assert.True(IsDate(rs(0)("Att")))
         Assert.StartsWith("Distance = ", CStr(rs.Last()("Att")))

@@ -71,5 +71,10 @@ Public Class UtilitiesAboutTests
         Assert.True(Ui(Function() formGPSMain.Visible))
         Assert.Equal(1, Run(Sub() formGPSMain.MenuItem9.PerformClick(), "No").Count)
         Assert.False(Ui(Function() formSplash.Visible))
+
+        Run(Sub() formGPSMain.MenuItem9.PerformClick(), "Yes", "OK")
+        Run(Sub() WndProc(formSplash, Message.Create(formSplash.Handle, &H10, IntPtr.Zero, IntPtr.Zero)))
+        Assert.True(App.Running)
+        Assert.True(Ui(Function() formGPSMain.Visible AndAlso Not formSplash.Visible))
     End Sub
 End Class

@@ -9,7 +9,7 @@ Public Class ViewTests
         Run(Sub() formGPSMain.MenuItem6.PerformClick(), MakeAsc("View", "P1,5044203.88,456287.745,1500,TREE", "P2,5050000,453000,1400,ROCK"), "OK")
         Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & sJob)
             cn.Open()
-            Call New Mono.Data.Sqlite.SqliteCommand("INSERT INTO Points (Point, MyText, North, Deleted) VALUES (3, 'P3', 5040000, 1)", cn).ExecuteNonQuery()
+            Call New Mono.Data.Sqlite.SqliteCommand("INSERT INTO Points (Point, MyText, North, Deleted, GPSLat) VALUES (3, 'P3', 5040000, 1, 45.55)", cn).ExecuteNonQuery()
         End Using
         Run(Sub() formGPSMain.MenuItem4.PerformClick(), sJob)
         Run(Sub() formGPSMain.MenuItem16.PerformClick())
@@ -25,7 +25,8 @@ Public Class ViewTests
         Assert.Equal("P3|5040000|False|True|3 of 3", Record())
 
         Assert.Equal({"Search", "P2[Waypoint] found."}, Run(Sub() formViewPoints.cSearch.PerformClick(), "P2[Waypoint]", "OK"))
-        Assert.Equal("2 of 3", Ui(Function() formViewPoints.LTotalRecords.Text))
+        Assert.Equal("P2|5050000|True|False|2 of 3", Record())
+        Assert.Equal("  0°00'00.00000""", Ui(Function() formViewPoints.tLat.Text))
         Assert.Equal({"Search", "P9 not found."}, Run(Sub() formViewPoints.cSearch.PerformClick(), "P9", "OK"))
     End Sub
 
