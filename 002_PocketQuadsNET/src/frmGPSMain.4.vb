@@ -715,7 +715,7 @@ Partial Public Class frmGPSMain
                 ' Pan the image down
                 Dim Y, X As Long
                 Game1.DrawBackgroundScrollGetOffsets(X, Y)
-                If (Y + ScrollAmount) <= ImageH Then
+                If Y + BackgroundH + ScrollAmount < ImageH Then
                     Game1.DrawBackgroundScrollSetOffsets(X, Y + ScrollAmount)
                 End If
 

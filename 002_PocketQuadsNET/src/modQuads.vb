@@ -991,7 +991,7 @@ LeaveFunction:
                 gKeepFC = formGPSMain.tRecordText.Text
                 gKeepAtt = Now
                 formGPSMain.LRecording.Text = "Recording..." & AutoPointNum
-                StoreNewPoint()
+                StoreRecordedPoint()
             End If
         ElseIf formGPSMain.oDistance.Checked = True Then
             Dim tLength As Double
@@ -1006,11 +1006,26 @@ LeaveFunction:
                 gKeepFC = formGPSMain.tRecordText.Text
                 gKeepAtt = "Distance = " & FIXStr(tLength, -3) & " @ " & Now
                 formGPSMain.LRecording.Text = "Recording..." & AutoPointNum
-                StoreNewPoint()
+                StoreRecordedPoint()
                 gLastN = gKeepN
                 gLastE = gKeepE
             End If
         End If
+    End Sub
+
+    ''' <summary>
+    ''' A recorded point is known by its North/East alone, so it is stored as Enter Point stores its
+    ''' points: on Slice 0 with X/Y and offsets 0, where PlotImportedPoints places it on the image.
+    ''' </summary>
+    Private Sub StoreRecordedPoint()
+        Dim aSaveNum As Integer = ImageIndex
+        gKeepX = 0
+        gKeepY = 0
+        gKeepFromOffsetX = 0
+        gKeepFromOffsetY = 0
+        ImageIndex = 0
+        StoreNewPoint()
+        ImageIndex = aSaveNum
     End Sub
 
     Public Sub DrawBreadCrumbs()

@@ -48,7 +48,11 @@ Public Class MapTests
         Key(Keys.Left)
         Key(Keys.Up)
         Assert.Equal({iEdge(0) - 10, iEdge(1) - 10}, Offsets())
+        Key(Keys.Up)
+        Key(Keys.Down)
+        Assert.Equal({iEdge(0) - 10, iEdge(1) - 10}, Offsets())
         Key(Keys.Right)
+        Key(Keys.Down)
         Assert.Equal({iEdge(0) - 10, iEdge(1) - 10}, Offsets())
     End Sub
 

@@ -68,7 +68,10 @@ Public Class PlaybackTests
             Assert.Equal("GPS Point", r("FCode"))
             Assert.Equal(Ui(Function() formGPSMain.cmbSize.Text), CStr(r("Points")))
         Next
-        TapOverview(CInt(rs(0)("Slice")))
+        ' The slice is reloaded: each point is drawn where the GPS cursor was, none at the top left.
+        TapOverview(1)
+        TapOverview(4)
+        Assert.Equal({Color.DarkViolet.ToArgb, TileColor(4).ToArgb}, {MapPixel(24, 140), MapPixel(1, 1)})
         Assert.Equal({"1", "2"}, rs.Take(2).Select(Function(r) r("MyText")))
         Assert.True(IsDate(rs(0)("Att")))
         Assert.StartsWith("Distance = ", CStr(rs.Last()("Att")))
