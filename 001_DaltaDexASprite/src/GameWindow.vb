@@ -911,6 +911,7 @@ Public Class GameWindow
             Return True
         End If
 
+        graphTemp.Dispose()
         Return False
     End Function
 

@@ -19,8 +19,11 @@ Public Class Sound
 
     Private Declare Function PlaySoundCE Lib "coredll.dll" Alias "PlaySoundW" (ByVal lpszName As String, ByVal hModule As Integer, ByVal dwFlags As Integer) As Integer
     Private Declare Function PlaySoundNT Lib "winmm.dll" Alias "PlaySoundA" (ByVal lpszName As String, ByVal hModule As Integer, ByVal dwFlags As Integer) As Integer
-    Private Declare Function PlaySoundBytesCE Lib "CoreDll.dll" Alias "PlaySound" (ByVal szSound() As Byte, ByVal hModule As IntPtr, ByVal dwFlags As Integer) As Int32
-    Private Declare Function PlaySoundBytesNT Lib "winmm.dll" Alias "PlaySound" (ByVal szSound() As Byte, ByVal hModule As IntPtr, ByVal dwFlags As Integer) As Integer
+    Private Declare Function PlaySoundBytesCE Lib "CoreDll.dll" Alias "PlaySound" (ByVal szSound As IntPtr, ByVal hModule As IntPtr, ByVal dwFlags As Integer) As Int32
+    Private Declare Function PlaySoundBytesNT Lib "winmm.dll" Alias "PlaySound" (ByVal szSound As IntPtr, ByVal hModule As IntPtr, ByVal dwFlags As Integer) As Integer
+    ' Asynchronous play reads the WAV image after PlaySound has returned, so the image last played
+    ' stays pinned until the next one replaces it.
+    Private Shared m_hSound As GCHandle
 
     ''' <summary>
     ''' Play a Wav file
@@ -40,12 +43,16 @@ Public Class Sound
     ''' </summary>
     ''' <param name="btBytes">The bytes of the Wav file.</param>
     Shared Function Play(ByRef btBytes() As Byte) As Object
+        Dim hOld As GCHandle = m_hSound
+        m_hSound = GCHandle.Alloc(btBytes, GCHandleType.Pinned)
         If System.Environment.OSVersion.Platform = PlatformID.WinCE Then
             ' With SND_MEMORY the array must hold a complete WAV file image, header included. The
             ' API result, nonzero on success, is returned boxed.
-            Return PlaySoundBytesCE(btBytes, IntPtr.Zero, SND_MEMORY Or SND_ASYNC)
+            Play = PlaySoundBytesCE(m_hSound.AddrOfPinnedObject, IntPtr.Zero, SND_MEMORY Or SND_ASYNC)
         Else
-            Return PlaySoundBytesNT(btBytes, IntPtr.Zero, SND_MEMORY Or SND_ASYNC)
+            Play = PlaySoundBytesNT(m_hSound.AddrOfPinnedObject, IntPtr.Zero, SND_MEMORY Or SND_ASYNC)
         End If
+        ' The call above has stopped the earlier sound, so its image is released now.
+        If hOld.IsAllocated Then hOld.Free()
     End Function
 End Class

@@ -438,6 +438,7 @@ Public Class Sprite
         Dim bmImage As Bitmap = Nothing
         bmImage = New Bitmap(sFileName)
         Me.Load(bmImage, iOffSetX, iOffSetY, iFrameCount, iFrameWidth, iFrameHeight, iFramesPerRow)
+        bmImage.Dispose()
     End Sub
 
     ''' <summary>
@@ -448,6 +449,7 @@ Public Class Sprite
         Dim gr As Graphics
         Dim rctSrc, rctDst As Rectangle
         Dim bOkToLoad As Boolean
+        Dim iStartX As Integer = iOffSetX
 
         'Verify that the image is valid
         bOkToLoad = True
@@ -459,21 +461,22 @@ Public Class Sprite
 
         'Dimension the sprite's array of bitmaps
         For i = 0 To iFrameCount - 1
-            m_bmFrames(i) = New Bitmap(iFrameWidth, iFrameHeight)
-            ' The total is added to, not reset, so a second Load on the same sprite raises it by
+            ' A second Load replaces the frames, so the old bitmaps are freed and the total is
             ' the new frame count.
-            m_iTotalFrames += 1
+            If m_bmFrames(i) IsNot Nothing Then m_bmFrames(i).Dispose()
+            m_bmFrames(i) = New Bitmap(iFrameWidth, iFrameHeight)
+            m_iTotalFrames = i + 1
         Next i
 
         If bOkToLoad Then
             'Copy the sprite image to the proper bitmap in the sprite's array
             For i = 0 To iFrameCount - 1
-                ' New rows restart at x 0, not at the starting iOffSetX. With 3 per row and 32x32
-                ' frames from (0,0), frame 3 comes from (0,32).
+                ' New rows restart at the starting iOffSetX. With 3 per row and 32x32 frames from
+                ' (8,0), frame 3 comes from (8,32).
                 If i > 0 And i Mod iFramesPerRow = 0 Then
                     'Move down to next row
                     iOffSetY += iFrameHeight
-                    iOffSetX = 0
+                    iOffSetX = iStartX
                 End If
 
                 'Draw this frame to the buffer bitmap

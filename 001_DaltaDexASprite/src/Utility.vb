@@ -22,10 +22,15 @@ Public Class Utility
     ''' <param name="strBytes">An opened stream containing the array of bytes.</param>
     ''' <returns>The array of bytes</returns>
     Public Shared Function ReadBytesFromStream(ByRef strBytes As System.IO.Stream) As Byte()
-        ' VB array bounds are upper indexes, so the array holds Length + 1 bytes and the last one
-        ' is never written by Read.
-        Dim btBytes(CInt(strBytes.Length)) As Byte
-        strBytes.Read(btBytes, 0, CInt(Fix(strBytes.Length)))
+        ' VB array bounds are upper indexes, so Length - 1 gives Length bytes. Read may return
+        ' fewer bytes than asked for, so it is called until the array is full or the stream ends.
+        Dim btBytes(CInt(strBytes.Length) - 1) As Byte
+        Dim iRead As Integer = 0
+        Do While iRead < btBytes.Length
+            Dim iCount As Integer = strBytes.Read(btBytes, iRead, btBytes.Length - iRead)
+            If iCount = 0 Then Exit Do
+            iRead += iCount
+        Loop
         Return btBytes
     End Function
     ''' <summary>
@@ -38,13 +43,13 @@ Public Class Utility
     ''' <returns>Returns the angle in degrees when the two points are connected</returns>
     Public Shared Function GetAngleBetween(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer) As Decimal
         ' Atan2 gets the x difference first, so this angle is measured from the y axis.
-        Dim iAngle As Integer = CInt(57.27272727272727 * Math.Atan2(x2 - x1, y2 - y1))
+        Dim iAngle As Integer = CInt(180 / Math.PI * Math.Atan2(x2 - x1, y2 - y1))
         Dim iReturnAngle As Integer
         ' Maps to 0-359 degrees matching Sprite.Direction with y growing downward: (0,0)-(10,0)
         ' gives 0, (0,0)-(0,10) gives 90, (0,0)-(-10,0) gives 180.
         If iAngle >= 0 And iAngle <= 90 Then
             iReturnAngle = 90 - iAngle
-        ElseIf iAngle > -180 And iAngle < 0 Then
+        ElseIf iAngle >= -180 And iAngle < 0 Then
             iReturnAngle = Math.Abs(iAngle) + 90
         Else
             iReturnAngle = 180 - iAngle + 270

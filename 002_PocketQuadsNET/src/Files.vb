@@ -249,6 +249,9 @@ Module Files
             dbRSPoints.Close()
             dbRSPoints.Dispose()
             dbRSPoints = Nothing
+            dbRSLines.Close()
+            dbRSLines.Dispose()
+            dbRSLines = Nothing
             dbCN.Close()
             dbCN.Dispose()
             dbCN = Nothing
@@ -415,10 +418,12 @@ Module Files
 
         '---------------------------------------------------
         If WPString = "" Then
-            ' With no match the function returns the default False. For caller 1 the full
-            ' recordset is restored. For caller 2 the recordset is left filtered and positioned on
-            ' the found record. Caller 3 only copies the coordinates and waypoint name into the
-            ' From or To end of the inverse, chosen by Inverse.
+            ' With no match the full recordset is restored and the function returns the default
+            ' False. On a match, for caller 1 the full recordset is restored. For caller 2 the
+            ' recordset is left filtered and positioned on the found record. Caller 3 only copies
+            ' the coordinates and waypoint name into the From or To end of the inverse, chosen by
+            ' Inverse.
+            Call ReOpenPoints()
             Exit Function
         End If
 

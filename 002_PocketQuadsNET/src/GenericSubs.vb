@@ -181,7 +181,7 @@ Module GenericSubs
                         FC = ""
                     Case 2
                         dbN = Microsoft.VisualBasic.Left(str, gCommaLoc(1))
-                        dbE = Mid(str, gCommaLoc(1) + 1, gCommaLoc(2) - gCommaLoc(1))
+                        dbE = Mid(str, gCommaLoc(1) + 1, gCommaLoc(2) - gCommaLoc(1) - 1)
                         If gCommaLoc(2) = Len(str) Then
                             dbZ = "-9999"
                         Else
@@ -193,8 +193,8 @@ Module GenericSubs
 
                     Case 3
                         dbN = Microsoft.VisualBasic.Left(str, gCommaLoc(1))
-                        dbE = Mid(str, gCommaLoc(1) + 1, gCommaLoc(2) - gCommaLoc(1))
-                        dbZ = Mid(str, gCommaLoc(2) + 1, gCommaLoc(3) - gCommaLoc(2))
+                        dbE = Mid(str, gCommaLoc(1) + 1, gCommaLoc(2) - gCommaLoc(1) - 1)
+                        dbZ = Mid(str, gCommaLoc(2) + 1, gCommaLoc(3) - gCommaLoc(2) - 1)
                         If gCommaLoc(3) = Len(str) Then
                             Code = "-999"
                         Else
@@ -317,13 +317,14 @@ Module GenericSubs
 
             ColCount = 0
 
-            ' Every comma is counted and recorded, with 1-based positions, so a line with commas
-            ' in its last field can return more than 4.
+            ' Commas are recorded with 1-based positions up to the fourth, so commas in the last
+            ' field stay in it.
             For QuadLen = 1 To Len(TextIn)
                 ThisChar = Mid(TextIn, QuadLen, 1)
                 If StrComp(ThisChar, ",") = 0 Then
                     ColCount = ColCount + 1
                     gCommaLoc(ColCount) = QuadLen
+                    If ColCount = 4 Then Exit For
                 End If
 
             Next QuadLen
@@ -869,6 +870,9 @@ Module GenericSubs
 
         For x = 0 To (MyCols * BlockWidth) Step BlockWidth
             g.DrawLine(p, x, 0, x, Myheight)
+        Next x
+        For x = 0 To (MyRows * BlockHeight) Step BlockHeight
+            g.DrawLine(p, 0, x, MyWidth, x)
         Next x
 
         g.Dispose()

@@ -18,10 +18,8 @@ Module Calcs
         intMin = Int(((Math.Abs(DecDeg) - intDeg) * 60))
         dblSec = (3600 * System.Math.Abs(DecDeg)) - (3600 * intDeg) - (60 * intMin)
         intDeg = System.Math.Abs(intDeg): intMin = System.Math.Abs(intMin): dblSec = System.Math.Abs(dblSec)
-        ' And binds tighter than Or, so each afxLng is paired with its own threshold. These are
-        ' the values that would round up to 60 seconds at that precision, so they carry into the
-        ' minutes instead.
-        If dblSec >= 59.999995 And afxLng = 5 Or dblSec >= 59.995 And afxLng = 2 Or dblSec >= 59.95 And afxLng = 1 Or dblSec >= 59.5 And afxLng = 0 Then
+        ' Seconds that round up to 60 at afxLng places carry into the minutes instead.
+        If CDbl(FormatNumber(dblSec, afxLng, TriState.UseDefault, TriState.UseDefault, TriState.False)) >= 60 Then
             dblSec = 0 : intMin += 1
             If intMin = 60 Then intMin = 0 : intDeg += 1
         End If

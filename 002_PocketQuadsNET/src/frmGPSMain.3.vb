@@ -90,6 +90,7 @@ Partial Public Class frmGPSMain
             (Myassembly.GetName.Name & "." & _
             Myname & ".ico")
         Dim MyIcon As New Icon(MyStream)
+        MyStream.Close()
         Return MyIcon
     End Function
 
@@ -101,7 +102,6 @@ Partial Public Class frmGPSMain
         ElseIf e.Button Is btnOverview Then
             ' Each time the overview is shown it is pinned to the top-left and raised above Game1.
             If btnOverview.Pushed = True Then
-                ImageIndex += 1
                 fOverview.Visible = True
                 fOverview.Top = 0
                 fOverview.Left = 0
@@ -418,7 +418,7 @@ Partial Public Class frmGPSMain
         'Draw the current block based on theactive cell
         g.FillRectangle(bb, BoxX, BoxY, StartX - 1, StartY - 1)
         pn.Dispose()
-        g.Dispose()
+        bb.Dispose()
         GridRepaint = 0
         formGPSMain.LFileName.Text = gShowQuad
     End Sub
@@ -688,6 +688,10 @@ Partial Public Class frmGPSMain
         If NorthingIn.Text = String.Empty Then NorthingIn.Text = "-9999"
         If EastingIn.Text = String.Empty Then EastingIn.Text = "-9999"
         If ElevationIn.Text = String.Empty Then ElevationIn.Text = "-999"
+        If IsNumeric(ElevationIn.Text) = False Then
+            ShowMessage("Invalid Elevation.", 1)
+            Exit Sub
+        End If
 
         'make the following global, then call another routine!
         'These conversions are needed here - they are stored in the callee routine
@@ -777,6 +781,16 @@ Partial Public Class frmGPSMain
 
         Else
 
+            If IsNumeric(NorthingIn.Text) = False Then
+                ShowMessage("Invalid Northing.", 1)
+                ImageIndex = aSaveNum
+                Exit Sub
+            End If
+            If IsNumeric(EastingIn.Text) = False Then
+                ShowMessage("Invalid Easting.", 1)
+                ImageIndex = aSaveNum
+                Exit Sub
+            End If
             gKeepN = CDbl(NorthingIn.Text)
             gKeepE = CDbl(EastingIn.Text)
             gKeepZ = CDbl(ElevationIn.Text)

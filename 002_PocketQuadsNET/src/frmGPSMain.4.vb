@@ -484,7 +484,7 @@ Partial Public Class frmGPSMain
                 gKeepY + gKeepFromOffsetY - 15, True)
         Game1.DrawBackgroundScrollSetOffsets(gKeepFromOffsetX, gKeepFromOffsetY)
 
-        gKeepLayer = cmbTextLayer.GetItemText(cmbTextLayer.SelectedIndex)
+        gKeepLayer = cmbTextLayer.GetItemText(cmbTextLayer.SelectedItem)
 
         StoreNewPoint()
 
@@ -816,7 +816,10 @@ Partial Public Class frmGPSMain
     End Sub
 
     Private Sub cRecord_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cRecord.Click
-        If IsRecording = False Then
+        ' The interval must be a number, and in time mode give a timer of at least 1 ms.
+        If IsRecording = False And Not (IsNumeric(tInterval.Text) AndAlso (oTime.Checked = False Or CDbl(tInterval.Text) * 1000 >= 1)) Then
+            ShowMessage("Invalid Interval.", 1)
+        ElseIf IsRecording = False Then
             IsRecording = True
             cRecord.Text = "Stop"
             ' Only time mode uses the timer. tInterval holds seconds, so "1" gives 1000 ms. In

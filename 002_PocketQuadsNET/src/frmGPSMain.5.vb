@@ -236,7 +236,7 @@ Partial Public Class frmGPSMain
             .DrawLine(myPen, CInt(Poix), CInt(Poiy), CInt(xx(2)), CInt(yy(2)))
         End With
 
-        myGameBufferGraphics.Dispose()
+        myPen.Dispose()
 
     End Sub
 

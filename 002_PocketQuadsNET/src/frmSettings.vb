@@ -25,10 +25,10 @@ Public Class frmSettings
         ' GPSTimerRefresh is held in milliseconds but shown here in seconds.
         sStr = InputBox("Position Refresh Rate (sec's)", "Pocket Quads", Str(GPSTimerRefresh / 1000))
 
-        If IsNumeric(sStr) Then
+        If IsNumeric(sStr) AndAlso CDbl(sStr) * 1000 >= 1 Then
             dRate = CDbl(sStr)
-            ' Rates above 10 seconds are capped. For example, entering 2.5 gives an interval of
-            ' 2500 ms.
+            ' Rates above 10 seconds are capped, and rates under 1 ms are refused like text. For
+            ' example, entering 2.5 gives an interval of 2500 ms.
             If (dRate > 10) Then dRate = 10
 
             formGPS.GPSTimer.Interval = (CInt(dRate * 1000))

@@ -116,7 +116,7 @@ Partial Public Class frmViewPoints
         TabControl1.Visible = True
         WaitCursor(False)
 
-        ' When nothing matches, the form stays on the last record.
+        ' When nothing matches, the form stays on the last record and shows it.
         If bFound = True Then
             ShowMessage(ans & " found.", 1)
             tLat.Text = DMS(Val(Files.dbRSPoints.Fields("GPSLat").ToString))
@@ -126,6 +126,7 @@ Partial Public Class frmViewPoints
             Waypoint()
         Else
             ShowMessage(ans & " not found.", 1)
+            cLast_Click(sender, e)
         End If
     End Sub
 

@@ -106,9 +106,10 @@ Module modDefaults
         If StrComp(DefResult(4), "") = 0 Then
             formGPS.GPSTimer.Interval = 1000
         Else
-            ' The value is in seconds and capped at 10. For example 3 gives a 3000 ms timer.
+            ' The value is in seconds and kept within 1 to 10. For example 3 gives a 3000 ms timer.
             i = CInt(DefResult(4))
             If i > 10 Then i = 10
+            If i < 1 Then i = 1
             formGPS.GPSTimer.Interval = i * 1000
         End If
 

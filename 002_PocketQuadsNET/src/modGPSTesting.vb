@@ -1,7 +1,7 @@
 Module modGPSTesting
     ''' <summary>
-    ''' Returns False and shows a message when the test file is missing; otherwise the shared reader
-    ''' is left open for NextGPSPoint.
+    ''' Returns False and shows a message when the test file is missing, and False when it cannot
+    ''' be opened; otherwise the shared reader is left open for NextGPSPoint.
     ''' </summary>
     Public Function OpenGPSTestFile() As Boolean
         On Error Resume Next
@@ -17,6 +17,7 @@ Module modGPSTesting
         fsGPSTest = New System.IO.FileStream(FileName, System.IO.FileMode.Open)
         srGPSTest = New System.IO.StreamReader(fsGPSTest)
         srGPSTest.BaseStream.Seek(0, System.IO.SeekOrigin.Begin)
+        If Err.Number <> 0 Then Exit Function
         OpenGPSTestFile = True
         On Error GoTo 0
     End Function

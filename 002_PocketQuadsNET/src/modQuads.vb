@@ -806,6 +806,8 @@ LeaveFunction:
             afxLng = 5
             Tlat = SPC_lat
             Tlong = -SPC_long
+            CopyLat = Tlat
+            CopyLong = Tlong
             If Tneg = 1 Then
                 Tlat = CopyLat
                 Tlong = CopyLong
@@ -923,12 +925,12 @@ LeaveFunction:
             SumW = SumW + ImageSliceW(fil)
         Next
         For fil2 = 1 To ImageRows
-            SumHTest = SumHTest + ImageSliceH(fil2)
+            SumHTest = SumHTest + ImageSliceH((fil2 - 1) * ImageCols + 1)
             If PosY >= SumH And PosY < SumHTest Then
                 gCurrentRow = fil2
                 Exit For
             End If
-            SumH = SumH + ImageSliceH(fil2)
+            SumH = SumH + ImageSliceH((fil2 - 1) * ImageCols + 1)
         Next
         GetGPSQuadSlice = ((gCurrentRow - 1) * ImageCols) + gCurrentCol
         gGameX = PosX - SumW

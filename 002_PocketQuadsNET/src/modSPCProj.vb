@@ -895,9 +895,14 @@ Module modSPCProj
         spk = 1.001558917662
         spgama = Calcs.RAD(101.51383956)
 
-        ' Northing and easting are used as meters; inunit is not applied.
-        dblNorth = inn
-        dblEast = ine
+        ' This uses the same EngMet swap as SPCtoLL_TM. Inputs arrive in inunit units and become
+        ' meters.
+        Dim TempEng As Integer = modQuads.EngMet
+        modQuads.EngMet = 2
+        modQuads.Unit = inunit
+        dblNorth = SPC_cnvtd(inn)
+        dblEast = SPC_cnvtd(ine)
+        modQuads.EngMet = TempEng
 
         Dim dblPhi, dblGamma, spTemp, spseb, spsec, spsed, speid As Double
 

@@ -34,7 +34,7 @@ Public Class SoundUtilityTests
     Public Sub ReadBytesFromStreamReadsTheWholeStream()
         Dim st As IO.Stream = New IO.MemoryStream(New Byte() {7, 8, 9})
         Dim bt() As Byte = Utility.ReadBytesFromStream(st)
-        Assert.Equal(New Byte() {7, 8, 9, 0}, bt)
+        Assert.Equal(New Byte() {7, 8, 9}, bt)
     End Sub
 
     <Fact>

@@ -31,6 +31,15 @@ Public Class SpriteTests
         spr.FrameSpeed = 1
         spr.Animate()
         Assert.Equal(0, CInt(spr.CurrentFrame))
+
+        ' A second Load replaces the frames, and each row starts at the given x offset.
+        spr.Load(Strip(8, 3, Color.White, Color.Red, Color.Lime, Color.White, Color.Blue, Color.Yellow), 8, 0, 4, 8, 8, 2)
+        Dim iShown As New List(Of Integer)
+        For i As Integer = 1 To 5
+            iShown.Add(FrameColor(spr))
+            spr.NextFrame()
+        Next
+        Assert.Equal({Color.Red.ToArgb, Color.Lime.ToArgb, Color.Blue.ToArgb, Color.Yellow.ToArgb, Color.Red.ToArgb}, iShown)
     End Sub
 
     <Fact>

@@ -6,8 +6,13 @@ Public Class EnterPointTests
     <Fact>
     Public Sub ATypedNorthingAndEastingIsStoredAndDrawnOnTheQuad()
         Dim sJob As String = NewJobOnQuad("EnterNE")
+        Assert.Equal({"Invalid Northing."}, Run(Sub()
+                                                    formGPSMain.MenuItem12.PerformClick()
+                                                    formGPSMain.NorthingIn.Text = "5050000x"
+                                                    formGPSMain.AddSave.PerformClick()
+                                                End Sub, "OK"))
+        Assert.Equal(1, ImageIndex)
         Run(Sub()
-                formGPSMain.MenuItem12.PerformClick()
                 formGPSMain.NorthingIn.Text = "5050000"
                 formGPSMain.EastingIn.Text = "453000"
                 formGPSMain.ElevationIn.Text = "1500"

@@ -6,12 +6,16 @@ Public Class ImportExportTests
     <Fact>
     Public Sub ImportedPointsAreStoredAsWaypointsAndPlottedOnTheirQuad()
         Dim sJob As String = NewJobOnQuad("Import")
-        Dim sAsc As String = MakeAsc("Import", "P1,5044203.88,456287.745,1500,TREE", "no comma here")
+        Dim sAsc As String = MakeAsc("Import", "P1,5044203.88,456287.745,1500,TREE", "no comma here", "P2,5044203.88,456287.745", "P3,5044203.88,456287.745,1500", "P4,5044203.88,456287.745,1500,TREE,OAK")
         Dim shown = Run(Sub() formGPSMain.MenuItem6.PerformClick(), sAsc, "OK")
-        Assert.Equal("Import Report" & vbCrLf & "1 stored." & vbCrLf & "0 seconds to import.", shown.Last)
-        Dim row = Rows(sJob, "SELECT * From Points").Single
+        Assert.Equal("Import Report" & vbCrLf & "4 stored." & vbCrLf & "0 seconds to import.", shown.Last)
+        Dim pts = Rows(sJob, "SELECT * From Points Order By Point")
+        Dim row = pts(0)
         Assert.Equal({"P1[Waypoint]", "O45111E5", "0", "0", "TREE"}, {row("MyText"), row("Quad"), row("Slice"), row("Layer"), row("FCode")})
         Assert.Equal({5044203.88, 456287.745, 1500.0}, {row("North"), row("East"), row("Elev")})
+        ' Lines of two and three commas, and commas in the feature code.
+        Assert.Equal({"P2[Waypoint]|5044203.88|456287.745|-999|", "P3[Waypoint]|5044203.88|456287.745|1500|", "P4[Waypoint]|5044203.88|456287.745|1500|TREE,OAK"},
+                     pts.Skip(1).Select(Function(r) String.Join("|", r("MyText"), r("North"), r("East"), r("Elev"), r("FCode"))))
 
         TapOverview(4)
         Assert.Equal(4, ImageIndex)

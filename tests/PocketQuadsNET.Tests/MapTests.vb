@@ -15,6 +15,9 @@ Public Class MapTests
         Assert.Equal(2, ImageIndex)
         Assert.Equal(TileColor(2).ToArgb, MapPixel(100, 100))
         Wait(Function() Ui(Function() formGPSMain.LFileName.Text) = "O45111E5_2")
+        ToolbarClick(formGPSMain.btnOverview)
+        ToolbarClick(formGPSMain.btnOverview)
+        Assert.Equal({"2", "True"}, Ui(Function() {CStr(ImageIndex), CStr(formGPSMain.fOverview.Visible)}))
 
         For Each item In {(formGPSMain.MenuItem22, 100), (formGPSMain.MenuItem23, 250), (formGPSMain.MenuItem21, 24)}
             Run(Sub() item.Item1.PerformClick())

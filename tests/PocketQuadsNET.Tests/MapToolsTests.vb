@@ -114,6 +114,7 @@ Public Class MapToolsTests
             End Sub)
 
         Run(Sub() formSettings.cRefreshRate.PerformClick(), "2.5")
+        Run(Sub() formSettings.cRefreshRate.PerformClick(), "0")
         Assert.Equal(2500, Ui(Function() formGPS.GPSTimer.Interval))
         Run(Sub() formSettings.cRefreshRate.PerformClick(), "1")
 

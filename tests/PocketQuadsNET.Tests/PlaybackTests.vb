@@ -38,10 +38,16 @@ Public Class PlaybackTests
     Public Sub TheRecorderStoresPointsByTimeAndByDistance()
         Dim sJob As String = NewJob("Recorder")
         StartPlayback("45.55,-111.56")
+        Assert.Equal({"Invalid Interval."}, Run(Sub()
+                                                    ' As in a run where recording comes first.
+                                                    gKeepPoints = 0
+                                                    formGPSMain.MenuItem28.PerformClick()
+                                                    formGPSMain.tInterval.Text = ""
+                                                    formGPSMain.cRecord.PerformClick()
+                                                End Sub, "OK"))
         Run(Sub()
-                ' As in a run where recording comes first.
-                gKeepPoints = 0
-                formGPSMain.MenuItem28.PerformClick()
+                Assert.Equal("Start", formGPSMain.cRecord.Text)
+                formGPSMain.tInterval.Text = "1"
                 formGPSMain.cRecord.PerformClick()
             End Sub)
         Wait(Function() Rows(sJob, "SELECT * From Points").Count >= 2)

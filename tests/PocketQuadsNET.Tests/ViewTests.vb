@@ -28,6 +28,8 @@ Public Class ViewTests
         Assert.Equal("P2|5050000|True|False|2 of 3", Record())
         Assert.Equal("  0°00'00.00000""", Ui(Function() formViewPoints.tLat.Text))
         Assert.Equal({"Search", "P9 not found."}, Run(Sub() formViewPoints.cSearch.PerformClick(), "P9", "OK"))
+        Assert.Equal("P3|5040000|False|True|3 of 3", Record())
+        Assert.Equal(" 45°33'00.00000""", Ui(Function() formViewPoints.tLat.Text))
     End Sub
 
     <Fact>

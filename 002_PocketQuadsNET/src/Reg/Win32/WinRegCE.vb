@@ -136,7 +136,7 @@ Public Class WinRegCE
     End Function
 
     <DllImport("CoreDLL.DLL", EntryPoint:="RegSetValueEx")> _
-    Public Shared Function RegSetValueEx(ByVal hKey As IntPtr, ByVal lpValueName As String, ByVal Res1 As Integer, ByVal dwType As REGTYPE, ByRef lpData As IntPtr, ByVal cbData As Integer) As Integer
+    Public Shared Function RegSetValueEx(ByVal hKey As IntPtr, ByVal lpValueName As String, ByVal Res1 As Integer, ByVal dwType As REGTYPE, ByVal lpData As IntPtr, ByVal cbData As Integer) As Integer
     End Function
 
     ''' <summary>
