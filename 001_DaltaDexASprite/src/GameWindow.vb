@@ -44,11 +44,9 @@ Public Class GameWindow
 #Region " Timer functions "
 
   Public Sub TimerStartTimer(ByVal lMilliseconds As Integer)
-    Dim lInterval As Integer
-    lInterval = lMilliseconds
     ' A Windows Forms Timer ticks on the UI thread, so drawing and TimerFired run there too. An
     ' interval below 1 makes the Interval setter throw ArgumentOutOfRangeException.
-    m_tmTimer.Interval = lInterval
+    m_tmTimer.Interval = lMilliseconds
     m_tmTimer.Enabled = True
   End Sub
 
@@ -89,7 +87,7 @@ Public Class GameWindow
     m_bmDoubleBuffer = New Bitmap(m_iBoundsWidth, m_iBoundsHeight)
     m_gDoubleBuffer = Graphics.FromImage(m_bmDoubleBuffer)
     ' The double buffer starts filled with the black background brush.
-    m_gDoubleBuffer.FillRectangle(DirectCast(m_brsBackground, Brush), 0, 0, m_iBoundsWidth, m_iBoundsHeight)
+    m_gDoubleBuffer.FillRectangle(m_brsBackground, 0, 0, m_iBoundsWidth, m_iBoundsHeight)
 
     'the front buffer
     m_gFrontBuffer = CreateGraphics()
@@ -156,7 +154,7 @@ Public Class GameWindow
         End If
     End While
 
-    'flip the won buffer to the front buffer
+    'flip the back buffer to the front buffer
     m_gFrontBuffer.DrawImage(m_bmDoubleBuffer, 0, 0)
 
     'clear up the back buffer by looping through each sprite
@@ -252,7 +250,7 @@ Public Class GameWindow
 
     Private m_bmDoubleBuffer, m_bmBackground As Bitmap
     Private m_gFrontBuffer, m_gDoubleBuffer As Graphics
-    Private m_brsBackground As Object = New SolidBrush(Color.Black)
+    Private m_brsBackground As Brush = New SolidBrush(Color.Black)
     Private m_btTransRed, m_btTransGreen, m_btTransBlue As Byte
 
 #Region " Transparency Sprite Methods "
@@ -264,7 +262,7 @@ Public Class GameWindow
         ' and any future sprites.
         '
 
-        Dim tColor As Color = Color.FromArgb(CInt(red), CInt(green), CInt(blue))
+        Dim tColor As Color = Color.FromArgb(red, green, blue)
         ' The key is a single exact color, because the low and high values are the same. Only
         ' imaTransparency and the stored bytes change here. Sprites already added keep the color
         ' SpriteAdd gave them.
@@ -423,11 +421,11 @@ Public Class GameWindow
 
 #Region " Draw Vector Graphics Methods "
 
-    Private m_PenColor As Object = New Color
-    Private m_TextColor As Object = New Color
+    Private m_PenColor As New Color
+    Private m_TextColor As New Color
     Private m_FontName As String = "Tahoma"
     Private m_FontSize As Single = 8
-    Private m_FontStyle As Object = New FontStyle
+    Private m_FontStyle As New FontStyle
     Private m_BackWidth As Integer
     Private m_BackHeight As Integer
 
@@ -441,8 +439,7 @@ Public Class GameWindow
         ' Sets the color for vector drawing.
         ' NOTE: Call this function before attempting to do any filled drawing.
         '
-        Dim TextColor As Color = Color.FromArgb(CInt(Red), CInt(Green), CInt(Blue))
-        m_PenColor = TextColor
+        m_PenColor = Color.FromArgb(Red, Green, Blue)
     End Sub
 
     Public Sub DrawSetDrawColor(ByVal clrDraw As Color)
@@ -458,8 +455,7 @@ Public Class GameWindow
         ' Sets the color for vector text drawing.
         ' NOTE: Call this function before attempting to do any filled drawing.
         '
-        Dim TextColor As Color = Color.FromArgb(CInt(Red), CInt(Green), CInt(Blue))
-        m_TextColor = TextColor
+        m_TextColor = Color.FromArgb(Red, Green, Blue)
     End Sub
 
     Public Sub DrawSetTextColor(ByVal clrDraw As Color)
@@ -474,7 +470,7 @@ Public Class GameWindow
         ByVal iWidth As Integer, ByVal bDrawBackground As Boolean)
         '
         ' Draws a line on the current graphic context.
-        ' This is a major hack becuase .NET didn't want to let you set dashstyles
+        ' This is a major hack because .NET didn't want to let you set dashstyles
         ' with a line width > 1.  So I just did my own calculations and drew the objects
         ' as irregularly filled polygons.
         '
@@ -484,8 +480,8 @@ Public Class GameWindow
         Dim flHeading2 As Double
         ' m_PenColor starts as an empty Color (all zero, alpha 0), so anything drawn before
         ' DrawSetDrawColor is invisible.
-        Dim pPenColor As New Pen(DirectCast(m_PenColor, Color))
-        Dim brshPenColor As New SolidBrush(DirectCast(m_PenColor, Color))
+        Dim pPenColor As New Pen(m_PenColor)
+        Dim brshPenColor As New SolidBrush(m_PenColor)
         Dim grLine As Graphics
         Dim pLines(5) As Point
         Dim flWidthDiv2 As Double
@@ -522,8 +518,8 @@ Public Class GameWindow
                 'Third drag down the second
                 flHeading2 += System.Math.PI
                 If flHeading2 >= 2.0# * System.Math.PI Then flHeading2 -= 2 * System.Math.PI
-                flPtX += Math.Cos(flHeading2) * iWidth * 1
-                flPtY += Math.Sin(flHeading2) * iWidth * 1
+                flPtX += Math.Cos(flHeading2) * iWidth
+                flPtY += Math.Sin(flHeading2) * iWidth
                 pLines(3) = New Point(CInt(flPtX), CInt(flPtY))
 
                 'Fourth drag back down the first
@@ -571,8 +567,8 @@ Public Class GameWindow
                 flHeading2 += System.Math.PI
                 If flHeading2 >= 2 * System.Math.PI Then flHeading2 -= 2 * System.Math.PI
 
-                flPtX += Math.Cos(flHeading2) * iWidth * 1
-                flPtY += Math.Sin(flHeading2) * iWidth * 1
+                flPtX += Math.Cos(flHeading2) * iWidth
+                flPtY += Math.Sin(flHeading2) * iWidth
                 pLines(3) = New Point(CInt(flPtX), CInt(flPtY))
 
                 'Fourth drag back down the first
@@ -639,9 +635,9 @@ Public Class GameWindow
         ' Draws the specified text at the specified offset with the current font.
         ' The font color, style, and stuff must be specified before this call.
         '
-        Dim brsTextColor As New SolidBrush(DirectCast(m_TextColor, Color))
+        Dim brsTextColor As New SolidBrush(m_TextColor)
         ' A new Font is built and disposed on every call from the current name, size and style.
-        Dim fntText As New Font(m_FontName, m_FontSize, CType(m_FontStyle, FontStyle))
+        Dim fntText As New Font(m_FontName, m_FontSize, m_FontStyle)
         Dim grText As Graphics
 
         If bDrawBackground Then
@@ -663,8 +659,8 @@ Public Class GameWindow
                     ByVal iHeight As Integer, ByVal bDrawBackground As Boolean, _
                     ByVal bFill As Boolean)
 
-        Dim pPenColor As New Pen(DirectCast(m_PenColor, Color))
-        Dim brsPenColor As New SolidBrush(DirectCast(m_PenColor, Color))
+        Dim pPenColor As New Pen(m_PenColor)
+        Dim brsPenColor As New SolidBrush(m_PenColor)
         Dim grText As Graphics
 
         If bDrawBackground Then
@@ -693,8 +689,8 @@ Public Class GameWindow
     Public Sub DrawEllipse(ByVal X As Integer, ByVal Y As Integer, ByVal iWidth As Integer, _
                 ByVal iHeight As Integer, ByVal bDrawBackground As Boolean, ByVal bFill As Boolean)
 
-        Dim pPenColor As New Pen(DirectCast(m_PenColor, Color))
-        Dim brsPenColor As New SolidBrush(DirectCast(m_PenColor, Color))
+        Dim pPenColor As New Pen(m_PenColor)
+        Dim brsPenColor As New SolidBrush(m_PenColor)
         Dim grText As Graphics
 
         If bDrawBackground Then

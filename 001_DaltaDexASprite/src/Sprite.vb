@@ -85,7 +85,7 @@ Public Class Sprite
 
 #Region "Timers"
     ''' <summary>
-    ''' Counter than can be used to track activity, animation time, or a lifetime. Also used as a timer.
+    ''' Counter that can be used to track activity, animation time, or a lifetime. Also used as a timer.
     ''' </summary>
     ''' <value>An Integer counter.</value>
     ''' <returns>An Integer counter.</returns>
@@ -244,7 +244,6 @@ Public Class Sprite
     ''' Animate and before Display.
     ''' </summary>
     Sub EraseSprite(ByVal g As Graphics, ByVal bmBack As Bitmap, ByVal ScrollX As Integer, ByVal ScrollY As Integer, ByVal Zoom As Double)
-        Dim rctDst, rctSrc As Rectangle
         Dim bm As Bitmap
         Dim gr As Graphics
         Dim bmWidth, bmHeight As Integer
@@ -369,7 +368,7 @@ Public Class Sprite
 
 #Region "Frame Animation"
     ''' <summary>
-    ''' Turns on an animation cycle for the sprite. All normal timers still work. Sets the next frame of animation, fixes the up leg as the lifetime. 
+    ''' Turns on an animation cycle for the sprite. All normal timers still work. Sets the next frame of animation, moves the sprite and counts down the lifetime. 
     ''' </summary>
     Sub Animate()
         ' Steps FrameSpeed frames per call. Zero or a negative value leaves the frame unchanged.
@@ -432,7 +431,7 @@ Public Class Sprite
 
 #Region "Load From File Or Bitmap"
     ''' <summary>
-    ''' Loads in a bitmap and breaks from an image strip into seperate images.
+    ''' Loads in a bitmap and breaks from an image strip into separate images.
     ''' </summary>
     Sub Load(ByVal sFileName As String, ByVal iOffSetX As Integer, ByVal iOffSetY As Integer, ByVal iFrameCount As Integer, ByVal iFrameWidth As Integer, ByVal iFrameHeight As Integer, ByVal iFramesPerRow As Integer)
         Dim bmImage As Bitmap = Nothing
@@ -442,12 +441,11 @@ Public Class Sprite
     End Sub
 
     ''' <summary>
-    ''' Loads in a bitmap and breaks from an image strip into seperate images.
+    ''' Loads in a bitmap and breaks from an image strip into separate images.
     ''' </summary>
     Sub Load(ByVal b As Bitmap, ByVal iOffSetX As Integer, ByVal iOffSetY As Integer, ByVal iFrameCount As Integer, ByVal iFrameWidth As Integer, ByVal iFrameHeight As Integer, ByVal iFramesPerRow As Integer)
         Dim i As Integer
         Dim gr As Graphics
-        Dim rctSrc, rctDst As Rectangle
         Dim bOkToLoad As Boolean
         Dim iStartX As Integer = iOffSetX
 
