@@ -4,7 +4,7 @@ Option Explicit On
 Imports System.Data.SqlServerCe
 Imports System.Data.SqlClient
 
-Imports ASpriteDotNet
+Imports DaltaDex.ASprite
 
 Imports System.Drawing
 Imports System.Windows.Forms
@@ -16,7 +16,7 @@ Imports Microsoft.WindowsCE.Forms
 
 Imports System.Data.Common
 
-Imports GpsTools.NETCF.IO
+Imports GpsToolsNETcf
 Imports System.Math
 
 

@@ -1,7 +1,7 @@
 #Region " Imports "
 
 Imports OpenNETCF.Win32.RegistryAccess
-Imports SpriteDotNet
+Imports DaltaDex.ASprite
 
 Imports System.IO
 Imports OpenNETCF.Drawing
