@@ -147,10 +147,9 @@ Module Calcs
             End If
         ElseIf EngMet = 3 Then
             If Unit = 1 Then
-                ' 1199.9976 = 3937 × 0.3048.
-                RevCnvt = dist * 1200 / 1199.9976000000001
+                RevCnvt = dist * 1200 / (3937 * 0.3048)
             ElseIf Unit = 2 Then
-                RevCnvt = dist / 3.2808333333333333
+                RevCnvt = dist / (3937 / 1200)
             ElseIf Unit = 3 Then
                 RevCnvt = dist
             ElseIf Unit = 4 Then
@@ -166,7 +165,7 @@ Module Calcs
         Dim result As Double
         If Unit = 3 Then
             If EngMet = 1 Then
-                result = 1200 * dist / 1199.9976000000001
+                result = 1200 * dist / (3937 * 0.3048)
             ElseIf EngMet = 2 Then
                 result = dist * 1200 / 3937
             ElseIf EngMet = 3 Then
@@ -178,8 +177,7 @@ Module Calcs
             ElseIf EngMet = 2 Then
                 result = dist
             ElseIf EngMet = 3 Then
-                ' 0.3048006096012192 = 1200/3937.
-                result = dist / 0.3048006096012192
+                result = dist / (1200 / 3937)
             End If
         ElseIf Unit = 1 Then
             If EngMet = 1 Then

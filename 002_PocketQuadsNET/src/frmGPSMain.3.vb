@@ -227,12 +227,11 @@ Partial Public Class frmGPSMain
 
         'Set adjustments - later reset with registration
         AdjHn = 4985436.614
-        ' Both spans equal 2.4384 units per image pixel: 6800 * 2.4384 = 16581.12 north and 4817 *
-        ' 2.4384 = 11745.7728 east. They must change together with ImageTotalHeight and
-        ' ImageTotalWidth.
-        AdjLn = AdjHn - 16581.120000000003
+        ' Both spans are 2.4384 units per image pixel, 6800 north and 4817 east. They must change
+        ' together with ImageTotalHeight and ImageTotalWidth.
+        AdjLn = AdjHn - 6800 * 2.4384
         AdjLe = 637095.274
-        AdjHe = AdjLe + 11745.7728
+        AdjHe = AdjLe + 4817 * 2.4384
 
         ImageTotalWidth = 4817
         ImageTotalHeight = 6800
@@ -252,8 +251,8 @@ Partial Public Class frmGPSMain
         '0 = North,1 = South,2 = East,3 = West
         Direction = 0
         ScrollAmount = 10
-        ' 1200 / 3937 metres, the US survey foot.
-        US_Foot = 0.3048006096012192
+        ' The US survey foot in metres.
+        US_Foot = 1200 / 3937
         GPSOn = False
         SizeIntX = ImageW
         SizeIntY = ImageH
@@ -327,7 +326,7 @@ Partial Public Class frmGPSMain
 
         btnStake.Pushed = False
 
-        KMtoMPH = 0.6213699494949495
+        KMtoMPH = 1000 / US_Foot / 5280
 
         If IsNothing(formLineSettings) Then
             formLineSettings = New frmLineSettings

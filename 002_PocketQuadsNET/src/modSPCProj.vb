@@ -230,8 +230,8 @@ Module modSPCProj
 
         dblA4 = 4 * dbleta2
         dblA4 = dbleta2 * (9 + dblA4)
-        dblA4 = 0.08333333333333333 * (5 - dbltd ^ 2 + dblA4)
-        dblA6 = 0.002777777777777778 * (61 - 58 * dbltd ^ 2 + dbltd ^ 4 + dbleta2 * (270 - 330 * dbltd ^ 2))
+        dblA4 = 1 / 12 * (5 - dbltd ^ 2 + dblA4)
+        dblA6 = 1 / 360 * (61 - 58 * dbltd ^ 2 + dbltd ^ 4 + dbleta2 * (270 - 330 * dbltd ^ 2))
 
         'northing
         dblN_Coord = dblA2 * dblL ^ 2 * (1 + dblL ^ 2 * (dblA4 + dblA6 * dblL ^ 2))
@@ -257,8 +257,8 @@ Module modSPCProj
 
         'convergence
         dblC1 = -dbltd
-        dblC3 = 0.3333333333333333 * (1 + 3 * dbleta2 + 2 * dbleta2 ^ 2)
-        dblC5 = 0.06666666666666667 * (2 - dbltd ^ 2)
+        dblC3 = 1 / 3 * (1 + 3 * dbleta2 + 2 * dbleta2 ^ 2)
+        dblC5 = 1 / 15 * (2 - dbltd ^ 2)
         dblConvergence = dblC1 * dblL * (1 + dblL ^ 2 * (dblC3 + dblC5 * dblL ^ 2))
 
         'grid scale factor
@@ -444,8 +444,8 @@ Module modSPCProj
         dblB4 = 4 * dbleta2 ^ 2
         dblB4 = dbleta2 * (1 - 9 * dblTanPhi ^ 2 - dblB4)
         dblB4 = 3 * dblTanPhi ^ 2 + dblB4
-        dblB4 = -0.08333333333333333 * (5 + dblB4)
-        dblB6 = 0.002777777777777778 * (61 + 90 * dblTanPhi ^ 2 + 45 * dblTanPhi ^ 4 + dbleta2 * (46 - 252 * dblTanPhi ^ 2 - 90 * dblTanPhi ^ 4))
+        dblB4 = -1 / 12 * (5 + dblB4)
+        dblB6 = 1 / 360 * (61 + 90 * dblTanPhi ^ 2 + 45 * dblTanPhi ^ 4 + dbleta2 * (46 - 252 * dblTanPhi ^ 2 - 90 * dblTanPhi ^ 4))
         dblSq = dblQ ^ 2
         dblPhi = dblB4 + dblB6 * dblSq
         dblPhi = dblSq * dblPhi
@@ -453,9 +453,9 @@ Module modSPCProj
         dblPhi = dblPhiF + dblPhi
 
         'longitude
-        dblB3 = -0.16666666666666666 * (1 + 2 * dblTanPhi ^ 2 + dbleta2)
-        dblB5 = 0.008333333333333333 * (5 + 28 * dblTanPhi ^ 2 + 24 * dblTanPhi ^ 4 + dbleta2 * (6 + 8 * dblTanPhi ^ 2))
-        dblB7 = -0.0001984126984126984 * (61 + 662 * dblTanPhi ^ 2 + 1320 * dblTanPhi ^ 4 + 720 * dblTanPhi ^ 6)
+        dblB3 = -1 / 6 * (1 + 2 * dblTanPhi ^ 2 + dbleta2)
+        dblB5 = 1 / 120 * (5 + 28 * dblTanPhi ^ 2 + 24 * dblTanPhi ^ 4 + dbleta2 * (6 + 8 * dblTanPhi ^ 2))
+        dblB7 = -1 / 5040 * (61 + 662 * dblTanPhi ^ 2 + 1320 * dblTanPhi ^ 4 + 720 * dblTanPhi ^ 6)
         dblL = dblQ * (1 + dblQ ^ 2 * (dblB3 + dblQ ^ 2 * (dblB5 + dblB7 * dblQ ^ 2)))
         ' Subtracting from the central meridian matches the positive-west longitudes of
         ' LLtoSPC_TM.
@@ -463,13 +463,13 @@ Module modSPCProj
 
         'convergence
         dblC1 = dblTanPhi
-        dblC3 = -0.3333333333333333 * (1 + dblTanPhi ^ 2 - dbleta2 - 2 * dbleta2 ^ 2)
-        dblC5 = 0.06666666666666667 * (2 + 5 * dblTanPhi ^ 2 + 3 * dblTanPhi ^ 4)
+        dblC3 = -1 / 3 * (1 + dblTanPhi ^ 2 - dbleta2 - 2 * dbleta2 ^ 2)
+        dblC5 = 1 / 15 * (2 + 5 * dblTanPhi ^ 2 + 3 * dblTanPhi ^ 4)
         dblConvergence = dblC1 * dblQ * (1 + dblQ ^ 2 * (dblC3 + dblC5 * dblQ ^ 2))
 
         'grid scale factor
         dblG2 = 0.5 * (1 + dbleta2)
-        dblG4 = 0.08333333333333333 * (1 + 5 * dbleta2)
+        dblG4 = 1 / 12 * (1 + 5 * dbleta2)
         dblScaleFactor = ScaleAtOrigin * (1 + dblG2 * dblQ ^ 2 * (1 + dblG4 * dblQ ^ 2))
 
         'convert angles from radians back to degrees
@@ -496,7 +496,7 @@ Module modSPCProj
         If Unit = 3 Then
             If EngMet = 1 Then
                 'my feet
-                spcnv = 1200 * dist / 1199.9976000000001
+                spcnv = 1200 * dist / (3937 * 0.3048)
 
             ElseIf EngMet = 2 Then
                 'my meter
@@ -517,7 +517,7 @@ Module modSPCProj
                 spcnv = dist
 
             ElseIf EngMet = 3 Then
-                spcnv = dist / (0.3048006096012192)
+                spcnv = dist / (1200 / 3937)
             End If
 
         ElseIf Unit = 1 Then
