@@ -75,10 +75,9 @@ Module Calcs
     Public Function ToDec(ByVal DMSInStr As String) As Double
         Dim strSec As String, strMin As String, strDeg As String
         Dim dblTmp As Double, dblTmp1 As Double, dblTmp2 As Double
-        Dim strInput As String
         Dim i, j As Integer
         Dim temparray(2) As Integer
-        Dim result, placeholder As Double
+        Dim result As Double
         'If no input given, return with error
         If DMSInStr = "" Then
             ToDec = -1

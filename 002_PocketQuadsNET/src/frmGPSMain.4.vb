@@ -402,8 +402,6 @@ Partial Public Class frmGPSMain
                         LineOffX2 = gKeepFromOffsetX
                         LineOffY2 = gKeepFromOffsetY
 
-                        ' Add the line to the layer
-                        Dim al As Long = 1
                         ' Draw the Line
                         Game1.DrawBackgroundScrollSetOffsets(0, 0)
                         Game1.DrawLine(LineX1 + LineOffX1, LineY1 + LineOffY1, LineX2 + LineOffX2, LineY2 + LineOffY2, gKeepLineWidth, True)
@@ -432,10 +430,6 @@ Partial Public Class frmGPSMain
     End Sub
 
     Private Sub cColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cColor.Click
-        Dim TextColor As Color
-
-        TextColor = Color.FromArgb(gKeepTextRed, gKeepTextGreen, gKeepTextBlue)
-
         ColorDialog1.ShowDialog()
 
         tUserText.ForeColor = ColorDialog1.Color
@@ -520,10 +514,6 @@ Partial Public Class frmGPSMain
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Dim LineColor As Color
-
-        LineColor = Color.FromArgb(gKeepRed, gKeepGreen, gKeepBlue)
-
         ColorDialog2.ShowDialog()
 
         PB1.BackColor = ColorDialog2.Color

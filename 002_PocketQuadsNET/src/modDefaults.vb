@@ -10,7 +10,6 @@ Module modDefaults
         Dim i As Integer
         Dim TestString As String
         Dim iCount As Integer
-        Dim iLoc As Integer
         Dim Units As String
         Dim col As Integer
         Dim sR As System.IO.StreamReader

@@ -76,14 +76,11 @@ Module modGPSTesting
     ''' the map and marker, then run stakeout and recording.
     ''' </summary>
     Public Sub GPSTestEvent()
-        Dim dRadius As Double
         Dim bOK As Boolean
         Dim bNewPoint As Boolean
         Dim dLatitude As Double
         Dim dLongitude As Double
 
-        Dim d1, d2 As DateTime
-        d1 = Now
 
         bNewPoint = NextGPSPoint(dLatitude, dLongitude)
 
@@ -92,10 +89,7 @@ Module modGPSTesting
         gLat = dLatitude
         gLong = dLongitude
 
-        Dim dN, dE As Double
         Dim iTemp As Integer
-        Dim result As Long
-        Dim NewTitle As String
 
         ' afxLng is held at 5 only for the two DMS calls and then put back, so the global keeps
         ' its earlier value for everything else.

@@ -77,15 +77,10 @@ Module modQuads
 
     Public Function FromWGS84ToJob(ByVal dLat As Double, ByVal dLong As Double) As Boolean
 
-        Dim fil As Int32 'loop counters
         Dim dneg As Int32 'negative sign
         Dim DatumFrom As Int32 'datum tested for
         Dim dlat_temp As Double 'latitude  in WGS84
         Dim dlong_temp As Double 'longitude  in WGS84
-
-        Dim iup As Int32 'upper datum
-        Dim ilow As Int32 'lower datem
-        Dim glob As Int32 'WGS84
 
         afxLng = 5
         dlat_temp = dLat
@@ -158,15 +153,10 @@ Module modQuads
 
     Public Function FromWGS84ToImage(ByVal dLat As Double, ByVal dLong As Double) As Boolean
 
-        Dim fil As Int32 'loop counters
         Dim dneg As Int32 'negative sign
         Dim DatumFrom As Int32 'datum tested for
         Dim dlat_temp As Double 'latitude  in WGS84
         Dim dlong_temp As Double 'longitude  in WGS84
-
-        Dim iup As Int32 'upper datum
-        Dim ilow As Int32 'lower datem
-        Dim glob As Int32 'WGS84
 
         afxLng = 5 'dd mm ss.ssss
         dlat_temp = dLat
@@ -261,12 +251,7 @@ Module modQuads
     End Function
 
     Public Sub MatchImageZone(ByVal sDatum As String, ByVal sZone As String)
-        Dim fil As Integer 'loop counters
         Dim fil2 As Integer
-        Dim dneg As Integer 'negative sign
-        Dim DatumFrom As Integer 'datum tested for
-        Dim dlat_temp As Double 'latitude  in WGS84
-        Dim dlong_temp As Double 'longitude  in WGS84
         Dim Matched As Boolean
         Dim tem As String
 
@@ -296,12 +281,7 @@ LeaveFunction:
     End Sub
 
     Public Sub MatchJobZone(ByVal sDatum As String, ByVal sZone As String, ByVal sState As String)
-        Dim fil As Integer 'loop counters
         Dim fil2 As Integer
-        Dim dneg As Integer 'negative sign
-        Dim DatumFrom As Integer 'datum tested for
-        Dim dlat_temp As Double 'latitude  in WGS84
-        Dim dlong_temp As Double 'longitude  in WGS84
         Dim Matched As Boolean
         Dim tem As String
 
@@ -746,15 +726,12 @@ LeaveFunction:
     Public Function FromImageToJob(ByVal UTMn As Double, ByVal UTMe As Double, ByVal ScreenCoor As Boolean) As Boolean
         Dim Combo1Index As Int32
         Dim Combo2Index As Int32
-        Dim Combo3Index As Int32
-        Dim InputCoord As Int32
         Dim Tneg As Int32
         Dim DatumFrom As Boolean
         Dim CopyLat As Double
         Dim CopyLong As Double
         Dim Tlat As Double
         Dim Tlong As Double
-        Dim temp As Double
 
         ' With ScreenCoor True the arguments are ignored and the ImageN/ImageE already held are
         ' converted.
@@ -944,7 +921,6 @@ LeaveFunction:
     Public Function FromJobToImage(ByVal UTMn As Double, ByVal UTMe As Double, ByVal ScreenCoor As Boolean) As Boolean
         Dim Combo1Index As Integer
         Dim Combo2Index As Integer
-        Dim Combo3Index As Integer
         Dim Tlat As Double
         Dim Tlong As Double
 
