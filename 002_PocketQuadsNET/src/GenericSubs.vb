@@ -116,14 +116,14 @@ Module GenericSubs
         Dim iPtr As Integer
         Dim NPts As Long
         Dim NVal, EVal, ZVal As Double
-        Dim str, dbE, dbN, dbZ, FC, Code As String
+        Dim str, sNorth, sName, sEast, FC, sElev As String
         Dim dbText As String
         Dim j As Long
-        Dim sTestA As Integer
-        Dim sTestT As String
+        Dim iKeepIndex As Integer
+        Dim sKeepQuad As String
 
 
-        Dim sw1x As New StreamReader(New FileStream(ImportPtsFileName, FileMode.Open))
+        Dim srImport As New StreamReader(New FileStream(ImportPtsFileName, FileMode.Open))
 
         dbEngine = New AdoceEngine
 
@@ -141,8 +141,8 @@ Module GenericSubs
 
         ' ImageIndex is forced to 0 for every point in the loop, so the caller's CurrentQuad and
         ' ImageIndex are saved here and put back after the last line.
-        sTestT = CurrentQuad
-        sTestA = ImageIndex
+        sKeepQuad = CurrentQuad
+        iKeepIndex = ImageIndex
 
         gKeepFont = "Tahoma"
         gKeepPoints = CInt(formGPSMain.cmbSize.GetItemText(formGPSMain.cmbSize.Items(formGPSMain.cmbSize.SelectedIndex)))
@@ -153,10 +153,10 @@ Module GenericSubs
 
         ' NPts counts every line read, including skipped ones; j counts only the points stored and
         ' is what the report shows.
-        Do While sw1x.Peek >= 0
+        Do While srImport.Peek >= 0
             NPts = NPts + 1
 
-            str = sw1x.ReadLine.ToString
+            str = srImport.ReadLine
 
             'This procedure will set the global variable gCommaLoc for up to 4 commas found in the soure string
             iPtr = ImportReadLine(str)
@@ -169,44 +169,44 @@ Module GenericSubs
                         ' and that comma is stripped below. Case 4 example:
                         ' "P1,100.5,200.25,10,TREE" has commas at 3, 9, 16 and 19, giving "P1",
                         ' "100.5", "200.25", "10" and "TREE".
-                        dbN = Microsoft.VisualBasic.Left(str, gCommaLoc(1))
+                        sName = Microsoft.VisualBasic.Left(str, gCommaLoc(1))
                         If gCommaLoc(1) = Len(str) Then
-                            dbE = "-9999"
+                            sNorth = "-9999"
                         Else
-                            dbE = Microsoft.VisualBasic.Right(str, Len(str) - gCommaLoc(1))
+                            sNorth = Microsoft.VisualBasic.Right(str, Len(str) - gCommaLoc(1))
 
                         End If
-                        dbZ = "-9999"
-                        Code = "-999"
+                        sEast = "-9999"
+                        sElev = "-999"
                         FC = ""
                     Case 2
-                        dbN = Microsoft.VisualBasic.Left(str, gCommaLoc(1))
-                        dbE = Mid(str, gCommaLoc(1) + 1, gCommaLoc(2) - gCommaLoc(1) - 1)
+                        sName = Microsoft.VisualBasic.Left(str, gCommaLoc(1))
+                        sNorth = Mid(str, gCommaLoc(1) + 1, gCommaLoc(2) - gCommaLoc(1) - 1)
                         If gCommaLoc(2) = Len(str) Then
-                            dbZ = "-9999"
+                            sEast = "-9999"
                         Else
-                            dbZ = Microsoft.VisualBasic.Right(str, Len(str) - gCommaLoc(2))
+                            sEast = Microsoft.VisualBasic.Right(str, Len(str) - gCommaLoc(2))
 
                         End If
-                        Code = "-999"
+                        sElev = "-999"
                         FC = ""
 
                     Case 3
-                        dbN = Microsoft.VisualBasic.Left(str, gCommaLoc(1))
-                        dbE = Mid(str, gCommaLoc(1) + 1, gCommaLoc(2) - gCommaLoc(1) - 1)
-                        dbZ = Mid(str, gCommaLoc(2) + 1, gCommaLoc(3) - gCommaLoc(2) - 1)
+                        sName = Microsoft.VisualBasic.Left(str, gCommaLoc(1))
+                        sNorth = Mid(str, gCommaLoc(1) + 1, gCommaLoc(2) - gCommaLoc(1) - 1)
+                        sEast = Mid(str, gCommaLoc(2) + 1, gCommaLoc(3) - gCommaLoc(2) - 1)
                         If gCommaLoc(3) = Len(str) Then
-                            Code = "-999"
+                            sElev = "-999"
                         Else
-                            Code = Microsoft.VisualBasic.Right(str, Len(str) - gCommaLoc(3))
+                            sElev = Microsoft.VisualBasic.Right(str, Len(str) - gCommaLoc(3))
 
                         End If
                         FC = ""
                     Case 4
-                        dbN = Microsoft.VisualBasic.Left(str, gCommaLoc(1))
-                        dbE = Mid(str, gCommaLoc(1) + 1, gCommaLoc(2) - gCommaLoc(1) - 1)
-                        dbZ = Mid(str, gCommaLoc(2) + 1, gCommaLoc(3) - gCommaLoc(2) - 1)
-                        Code = Mid(str, gCommaLoc(3) + 1, gCommaLoc(4) - gCommaLoc(3) - 1)
+                        sName = Microsoft.VisualBasic.Left(str, gCommaLoc(1))
+                        sNorth = Mid(str, gCommaLoc(1) + 1, gCommaLoc(2) - gCommaLoc(1) - 1)
+                        sEast = Mid(str, gCommaLoc(2) + 1, gCommaLoc(3) - gCommaLoc(2) - 1)
+                        sElev = Mid(str, gCommaLoc(3) + 1, gCommaLoc(4) - gCommaLoc(3) - 1)
                         If gCommaLoc(4) = Len(str) Then
                             FC = String.Empty
                         Else
@@ -214,25 +214,24 @@ Module GenericSubs
                         End If
                 End Select
 
-                ' Despite the names, dbE holds north, dbZ holds east and Code holds elevation.
                 ' Non-numeric or missing values become -9999 for north and east and -999 for
                 ' elevation.
-                dbText = Replace(dbN, ",", "")
+                dbText = Replace(sName, ",", "")
 
-                If IsNumeric(dbE) Then
-                    NVal = CDbl(dbE)
+                If IsNumeric(sNorth) Then
+                    NVal = CDbl(sNorth)
                 Else
                     NVal = -9999
                 End If
 
-                If IsNumeric(dbZ) Then
-                    EVal = CDbl(dbZ)
+                If IsNumeric(sEast) Then
+                    EVal = CDbl(sEast)
                 Else
                     EVal = -9999
                 End If
 
-                If IsNumeric(Code) Then
-                    ZVal = CDbl(Code)
+                If IsNumeric(sElev) Then
+                    ZVal = CDbl(sElev)
                 Else
                     ZVal = -999
                 End If
@@ -272,11 +271,11 @@ Module GenericSubs
 
         Loop
 
-        sw1x.Close()
+        srImport.Close()
 
         'Added for ver2.2.2.0 (south africa)
-        CurrentQuad = sTestT
-        ImageIndex = sTestA
+        CurrentQuad = sKeepQuad
+        ImageIndex = iKeepIndex
 
         dbEngine.Flush()
 
@@ -639,10 +638,10 @@ Module GenericSubs
 
     End Sub
 
-    Public Sub ExportEntireASC(ByVal ImportPtsFileName As String)
+    Public Sub ExportEntireASC(ByVal ExportFileName As String)
         Dim strTemp As String
         Dim strDelimeterIn As String
-        Dim dN As Double
+        Dim dScale As Double
 
 
         Dim dClickN As Double
@@ -664,7 +663,7 @@ Module GenericSubs
         Dim NumPlaces As Integer
 
         NumPlaces = CInt(formGPSMain.DecimalPlaces.Text)
-        dN = CDbl(formGPSMain.ScaleFactor.Text)
+        dScale = CDbl(formGPSMain.ScaleFactor.Text)
 
         Dim TempX, TempY As Double
         Dim TempDMS, TempLat As String
@@ -686,7 +685,7 @@ Module GenericSubs
             Exit Sub
         Else
             Call WaitCursor(True)
-            Dim sw1 As New StreamWriter(New FileStream(ImportPtsFileName, FileMode.Create))
+            Dim sw1 As New StreamWriter(New FileStream(ExportFileName, FileMode.Create))
 
             'Header and headings
             If formGPSMain.ExportHeader.Checked Then
@@ -715,14 +714,14 @@ Module GenericSubs
                 TempX = CDbl(dbRSPoints.Fields("North").Value)
                 ' The scale factor is applied to North, East, ClickN and ClickE but not to Elev.
                 ' Example: north 1000 with scale 0.9996 and 3 places writes "999.600".
-                TempX = TempX * dN
+                TempX = TempX * dScale
                 ' FIXStr is passed -NumPlaces so the decimals come from the DecimalPlaces box.
                 ' Zero places gives Which = 0, which is whole-number formatting, so the result is
                 ' the same.
                 strTemp = strTemp & strDelimeterIn & FIXStr(TempX, -NumPlaces)
 
                 TempY = CDbl(dbRSPoints.Fields("East").Value)
-                TempY = TempY * dN
+                TempY = TempY * dScale
                 strTemp = strTemp & strDelimeterIn & FIXStr(TempY, -NumPlaces)
 
                 strTemp = strTemp & strDelimeterIn & FIXStr(CDbl(dbRSPoints.Fields("Elev").Value), -NumPlaces)
@@ -764,11 +763,11 @@ Module GenericSubs
                     strTemp = strTemp & strDelimeterIn & " "
                 End If
                 dClickN = CDbl(dbRSPoints.Fields("ClickN").Value)
-                dClickN = dClickN * dN
+                dClickN = dClickN * dScale
                 strTemp = strTemp & strDelimeterIn & FIXStr(dClickN, -NumPlaces)
 
                 dClickE = CDbl(dbRSPoints.Fields("ClickE").Value)
-                dClickE = dClickE * dN
+                dClickE = dClickE * dScale
                 strTemp = strTemp & strDelimeterIn & FIXStr(dClickE, -NumPlaces)
 
                 strTemp = strTemp & strDelimeterIn & Trim(Str(dbRSPoints.Fields("Units").Value))
@@ -865,8 +864,8 @@ Module GenericSubs
         ' MyCols and MyRows must be above zero. Zero makes the division infinite and CInt throws.
         ' CInt rounds, so a width of 240 over 7 columns gives 34, and lines fall at 0, 34 and so
         ' on up to 238.
-        BlockWidth = CInt(MyWidth / (MyCols * 1.0))
-        BlockHeight = CInt(Myheight / (MyRows * 1.0))
+        BlockWidth = CInt(MyWidth / MyCols)
+        BlockHeight = CInt(Myheight / MyRows)
 
         For x = 0 To (MyCols * BlockWidth) Step BlockWidth
             g.DrawLine(p, x, 0, x, Myheight)

@@ -34,7 +34,7 @@ Partial Public Class frmGPSMain
             SaveFileDialog1.Filter = "Pocket Quads (*.ppq)|*.ppq"
             response = SaveFileDialog1.ShowDialog()
             If response = DialogResult.OK Then
-                strSaveFile = SaveFileDialog1.FileName.ToString
+                strSaveFile = SaveFileDialog1.FileName
                 ' The job file is created first; a connection is opened only if CreateDB reports
                 ' success.
                 bolYes = CreateDB(strSaveFile)
@@ -372,14 +372,14 @@ Partial Public Class frmGPSMain
         ' so the closing line at ImageCols * StartX stays inside the panel, whose last pixel is
         ' Width - 1. For example, 240 / 8 = 30 becomes 29 and the grid ends at 232, while 241 / 8
         ' floors to 30 and ends at 240.
-        StartX = Int(GridWidth / (1 * ImageCols))
-        If StartX = GridWidth / (1 * ImageCols) Then
+        StartX = Int(GridWidth / ImageCols)
+        If StartX = GridWidth / ImageCols Then
             StartX = StartX - 1
         End If
         ' Rows follow the same rule as columns, using the height left after the two labels and a
         ' 4-pixel margin.
-        StartY = Int(y / (1 * ImageRows))
-        If StartY = y / (1 * ImageRows) Then
+        StartY = Int(y / ImageRows)
+        If StartY = y / ImageRows Then
             StartY = StartY - 1
         End If
         'recalc height
@@ -477,7 +477,7 @@ Partial Public Class frmGPSMain
             response = OpenFileDialog1.ShowDialog()
 
             If response = DialogResult.OK Then
-                PointsFile = OpenFileDialog1.FileName.ToString
+                PointsFile = OpenFileDialog1.FileName
                 ImportPoints(PointsFile)
             End If
             Game1.Visible = True
@@ -511,7 +511,7 @@ Partial Public Class frmGPSMain
         response = SaveFileDialog1.ShowDialog()
 
         If response = DialogResult.OK Then
-            strExport = SaveFileDialog1.FileName.ToString
+            strExport = SaveFileDialog1.FileName
             ExportEntireASC(strExport)
         End If
         Game1.Visible = True

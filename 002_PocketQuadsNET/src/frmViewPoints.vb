@@ -31,13 +31,13 @@ Partial Public Class frmViewPoints
         ' The binding manager keeps Position within 0 to Count - 1, so stepping past either end
         ' stays on the end record.
         tName.BindingContext(Files.dbRSPoints).Position -= 1
-        Dim abc As String
-        abc = Files.dbRSPoints.Fields("GPSLat").ToString
-        If abc = String.Empty Then abc = "0"
-        tLat.Text = DMS(CDbl(abc))
-        abc = Files.dbRSPoints.Fields("GPSLong").ToString
-        If abc = String.Empty Then abc = "0"
-        tLong.Text = DMS(CDbl(abc))
+        Dim fld As String
+        fld = Files.dbRSPoints.Fields("GPSLat").ToString
+        If fld = String.Empty Then fld = "0"
+        tLat.Text = DMS(CDbl(fld))
+        fld = Files.dbRSPoints.Fields("GPSLong").ToString
+        If fld = String.Empty Then fld = "0"
+        tLong.Text = DMS(CDbl(fld))
 
         IsDeleted()
         ShowPosition()
@@ -45,13 +45,13 @@ Partial Public Class frmViewPoints
     End Sub
     Private Sub cLast_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cLast.Click
         tName.BindingContext(Files.dbRSPoints).Position = tName.BindingContext(Files.dbRSPoints).Count - 1
-        Dim abc As String
-        abc = Files.dbRSPoints.Fields("GPSLat").ToString
-        If abc = String.Empty Then abc = "0"
-        tLat.Text = DMS(CDbl(abc))
-        abc = Files.dbRSPoints.Fields("GPSLong").ToString
-        If abc = String.Empty Then abc = "0"
-        tLong.Text = DMS(CDbl(abc))
+        Dim fld As String
+        fld = Files.dbRSPoints.Fields("GPSLat").ToString
+        If fld = String.Empty Then fld = "0"
+        tLat.Text = DMS(CDbl(fld))
+        fld = Files.dbRSPoints.Fields("GPSLong").ToString
+        If fld = String.Empty Then fld = "0"
+        tLong.Text = DMS(CDbl(fld))
 
         IsDeleted()
         Waypoint()
@@ -59,13 +59,13 @@ Partial Public Class frmViewPoints
     End Sub
     Private Sub cNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cNext.Click
         tName.BindingContext(Files.dbRSPoints).Position += 1
-        Dim abc As String
-        abc = Files.dbRSPoints.Fields("GPSLat").ToString
-        If abc = String.Empty Then abc = "0"
-        tLat.Text = DMS(CDbl(abc))
-        abc = Files.dbRSPoints.Fields("GPSLong").ToString
-        If abc = String.Empty Then abc = "0"
-        tLong.Text = DMS(CDbl(abc))
+        Dim fld As String
+        fld = Files.dbRSPoints.Fields("GPSLat").ToString
+        If fld = String.Empty Then fld = "0"
+        tLat.Text = DMS(CDbl(fld))
+        fld = Files.dbRSPoints.Fields("GPSLong").ToString
+        If fld = String.Empty Then fld = "0"
+        tLong.Text = DMS(CDbl(fld))
 
         IsDeleted()
         Waypoint()

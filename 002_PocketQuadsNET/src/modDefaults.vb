@@ -46,7 +46,7 @@ Module modDefaults
 
         i = 1
         Do While sR.Peek >= 0
-            TestString = sR.ReadLine.ToString
+            TestString = sR.ReadLine
             ' When a key appears on several lines, the last line wins.
             For i = 1 To col
                 If InStr(LCase(TestString), DefStr(i)) > 0 Then DefResult(i) = GetDefault(TestString, DefStr(i))
@@ -257,7 +257,7 @@ Module modDefaults
         WaitCursor(True)
         formGPSMain.cmbText.Items.Clear()
         Do While sr.Peek >= 0
-            ln = sr.ReadLine().ToString
+            ln = sr.ReadLine()
             If StrComp(ln, "") <> 0 Then formGPSMain.cmbText.Items.Add(ln)
         Loop
         WaitCursor(False)

@@ -38,7 +38,7 @@ Module modGPSTesting
         bNewPoint = False
 
         If srGPSTest.Peek >= 0 Then
-            scr = srGPSTest.ReadLine().ToString
+            scr = srGPSTest.ReadLine()
         Else
             ' At end of file the stream is rewound so the test track replays from the top. Sound3
             ' plays synchronously, so the tick waits until the sound ends.

@@ -56,8 +56,8 @@ Module modQuads
         Dim MyInt As Integer
         Dim ReturnVal As Integer
         If ImageCols = 0 Then Exit Function
-        MyInt = CInt(Int(ImageIndex * 1 / ImageCols))
-        If MyInt = ImageIndex * 1 / ImageCols Then
+        MyInt = CInt(Int(ImageIndex / ImageCols))
+        If MyInt = ImageIndex / ImageCols Then
             ReturnVal = MyInt - 1
         Else
             ReturnVal = MyInt
@@ -426,7 +426,7 @@ LeaveFunction:
 
         Dim fil As Integer
         Dim dpos As Integer
-        Dim str_Renamed As String
+        Dim strLine As String
         ' Only a missing file without the stop option returns False; every other exit, including
         ' the error messages, returns True.
         LoadQuadSheet = True
@@ -466,22 +466,22 @@ LeaveFunction:
         ImageTotalWidth = 0
         ImageTotalHeight = 0
         Do While NoteBookFile.Peek >= 0
-            str_Renamed = NoteBookFile.ReadLine.ToString
-            FindMatch(str_Renamed, "Datum=")
-            FindMatch(str_Renamed, "UTM_Zone=")
-            FindMatch(str_Renamed, "NWLat=")
-            FindMatch(str_Renamed, "NWLon=")
-            FindMatch(str_Renamed, "NELat=")
-            FindMatch(str_Renamed, "NELon=")
-            FindMatch(str_Renamed, "SELat=")
-            FindMatch(str_Renamed, "SELon=")
-            FindMatch(str_Renamed, "SWLat=")
-            FindMatch(str_Renamed, "SWLon=")
-            FindMatch(str_Renamed, "cols=")
-            FindMatch(str_Renamed, "rows=")
+            strLine = NoteBookFile.ReadLine
+            FindMatch(strLine, "Datum=")
+            FindMatch(strLine, "UTM_Zone=")
+            FindMatch(strLine, "NWLat=")
+            FindMatch(strLine, "NWLon=")
+            FindMatch(strLine, "NELat=")
+            FindMatch(strLine, "NELon=")
+            FindMatch(strLine, "SELat=")
+            FindMatch(strLine, "SELon=")
+            FindMatch(strLine, "SWLat=")
+            FindMatch(strLine, "SWLon=")
+            FindMatch(strLine, "cols=")
+            FindMatch(strLine, "rows=")
             ' Any line holding a comma is counted as one tile's "width,height", so header lines
             ' must not contain a comma.
-            FindMatch(str_Renamed, ",")
+            FindMatch(strLine, ",")
         Loop
         NoteBookFile.Close()
         ' Every tile must have been listed before widths are summed, because the tile count must
@@ -641,7 +641,7 @@ LeaveFunction:
             Exit Sub
         End If
 
-        FileString = Text1.ReadToEnd().ToString
+        FileString = Text1.ReadToEnd()
         Text1.Close()
 
         ' CRLF is folded to LF so a single character splits the lines.

@@ -243,12 +243,12 @@ Module modSPCProj
         dblE0 = SPC_goeast
         dblA1 = -dblR
         dblA3 = 1 - dbltd ^ 2 + dbleta2
-        dblA3 = dblA3 * 1 / 6
+        dblA3 = dblA3 / 6
         dblA5 = 58 * dbltd ^ 2
         dblA5 = dbleta2 * (14 - dblA5)
         dblA5 = 5 - 18 * dbltd ^ 2 + dbltd ^ 4 + dblA5
-        dblA5 = dblA5 * 1 / 120
-        dblA7 = (61 - 479 * dbltd ^ 2 + 179 * dbltd ^ 4 - dbltd ^ 6) * 1 / 5040
+        dblA5 = dblA5 / 120
+        dblA7 = (61 - 479 * dbltd ^ 2 + 179 * dbltd ^ 4 - dbltd ^ 6) / 5040
         dblE_Coord = dblA7 * dblL ^ 2
         dblE_Coord = dblL ^ 2 * (dblA5 + dblE_Coord)
         dblE_Coord = dblL ^ 2 * (dblA3 + dblE_Coord)
