@@ -1,4 +1,0 @@
-Partial Class frmGPSMain
-    Inherits System.Windows.Forms.Form
-
-End Class
