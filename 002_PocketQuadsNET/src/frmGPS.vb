@@ -155,18 +155,18 @@ Public Class frmGPS
             'now project onto appropriate projection
             SPC_Select(formSettings.Combo2.SelectedIndex)
 
-            Dim mxProjectN As Double, mxProjectE As Double
+            Dim Quad_N As Double, Quad_E As Double
 
             ' CnvtD reads the global Unit, so Unit must be set before these calls.
             If EngMet <> 2 Then
                 Unit = EngMet
                 GPSEast = CnvtD(GPSEast)
                 GPSNorth = CnvtD(GPSNorth)
-                mxProjectE = GeoReverseCompE(GPSEast)
-                mxProjectN = GeoReverseCompN(GPSNorth)
+                Quad_E = GeoReverseCompE(GPSEast)
+                Quad_N = GeoReverseCompN(GPSNorth)
             Else
-                mxProjectE = GeoReverseCompE(GPSEast)
-                mxProjectN = GeoReverseCompN(GPSNorth)
+                Quad_E = GeoReverseCompE(GPSEast)
+                Quad_N = GeoReverseCompN(GPSNorth)
             End If
 
             If formGPSMain.btnCenter.Pushed Then
@@ -217,7 +217,7 @@ Public Class frmGPS
                 End If
 
                 ' A new image slice is loaded only when the position moves to a different slice.
-                Dim k As Integer = GetGPSQuadSlice(mxProjectE, mxProjectN)
+                Dim k As Integer = GetGPSQuadSlice(Quad_E, Quad_N)
                 If k <> ImageIndex Then LoadImageSlice(k)
 
                 ' This keeps the viewport inside the image. For example, with BackgroundW 240,
@@ -228,7 +228,7 @@ Public Class frmGPS
                 ElseIf gGameX >= BackgroundW And gGameX <= ImageW - BackgroundW Then
                     x = CType(Math.Round(gGameX - (BackgroundW / 2)), Integer)
                 Else
-                    x = CType(Math.Round(CType((ImageW - BackgroundW), Single)), Integer)
+                    x = CType(Math.Round(ImageW - BackgroundW), Integer)
                 End If
 
 
@@ -237,13 +237,13 @@ Public Class frmGPS
                 ElseIf gGameY >= BackgroundH And gGameY <= ImageH - BackgroundH Then
                     y = CType(Math.Round(gGameY - (BackgroundH / 2)), Integer)
                 Else
-                    y = CType(Math.Round(CType((ImageH - BackgroundH), Single)), Integer)
+                    y = CType(Math.Round(ImageH - BackgroundH), Integer)
                 End If
                 ' A final clamp so the viewport never runs past the bottom or right edge of the
                 ' image.
-                If y + BackgroundH > ImageH Then y = CType(Math.Round(CType((ImageH - BackgroundH), Single)), Integer)
+                If y + BackgroundH > ImageH Then y = CType(Math.Round(ImageH - BackgroundH), Integer)
 
-                If x + BackgroundW > ImageW Then x = CType(Math.Round(CType((ImageW - BackgroundW), Single)), Integer)
+                If x + BackgroundW > ImageW Then x = CType(Math.Round(ImageW - BackgroundW), Integer)
 
                 formGPSMain.Game1.DrawBackgroundScrollSetOffsets(x, y)
 

@@ -35,7 +35,7 @@ Public Class frmViewSats
         End With
         Dim MyBackgroundImage As Bitmap = New Bitmap(Globals.MyPath & IO.Path.DirectorySeparatorChar & "SatBG.bmp")
         Game1.DrawBackgroundImage(MyBackgroundImage, 0, 0, True)
-        Game1.DrawSetTransparentColor(CType(0, Byte), CType(0, Byte), CType(0, Byte))
+        Game1.DrawSetTransparentColor(0, 0, 0)
         m_bmStar = New Bitmap(Globals.MyPath + IO.Path.DirectorySeparatorChar + "GPS_Sats.gif")
         ' The bitmap must be loaded before INITSats, because every sprite loads its frames from
         ' m_bmStar.
